@@ -18,12 +18,16 @@ Public Class SettingsTests
                    frm.cboプリンター.Text = "OTHER"
                    frm.btnCancel.PerformClick()
                End Sub)
-        Dim strHeader As String = "", strPrinter As String = ""
+        Dim strHeader As String = ""
+        Dim strDir = gstrTestPath & "/print17"
+        Environment.SetEnvironmentVariable("YD6001_PRINT_DIR", strDir)
         RunProgram(Sub()
                        strHeader = gFrmプリント範囲.CntHP.mcntHP_NAME(11)
-                       strPrinter = gstrPrinterNm
+                       SubChoose(2, 3, "2026/11/25")
+                       SubKey(6)
                    End Sub, blnKeepDefinition:=True)
         Assert.Equal("TESTPRN", strHeader)
-        Assert.Equal("TESTPRN", strPrinter)
+        Assert.Single(Directory.GetFiles(strDir, "TESTPRN_*.pdf"))
+        Directory.Delete(strDir, True)
     End Sub
 End Class
