@@ -6,10 +6,7 @@ Public Class CsvTests
         File.Delete(mstrFile)
         RunProgram(Sub()
                        actChoose()
-                       clsCommDB.mclsCommDB.gfncSaveDialog = Function(dlg)
-                                                                 dlg.FileName = mstrFile
-                                                                 Return DialogResult.OK
-                                                             End Function
+                       SubSaveAs(mstrFile)
                        SubKey(8)
                    End Sub)
         Return File.ReadAllLines(mstrFile, Text.Encoding.GetEncoding("Shift_JIS"))

@@ -50,10 +50,7 @@ Public Class ReportTests
         File.Delete(strFile)
         RunProgram(Sub()
                        SubChoose(2, 3, "2026/11/25")
-                       clsCommDB.mclsCommDB.gfncSaveDialog = Function(dlg)
-                                                                 dlg.FileName = strFile
-                                                                 Return DialogResult.OK
-                                                             End Function
+                       SubSaveAs(strFile)
                        SubKey(7)
                    End Sub)
         Assert.Equal("%PDF", Text.Encoding.ASCII.GetString(File.ReadAllBytes(strFile), 0, 4))

@@ -155,6 +155,14 @@ Public Module TestProgram
         End With
     End Sub
 
+    ''' <summary>Answers the program's save dialogs with strFile, as a person choosing it would.</summary>
+    Public Sub SubSaveAs(ByVal strFile As String)
+        clsCommDB.mclsCommDB.gfncSaveDialog = Function(dlg)
+                                                  dlg.FileName = strFile
+                                                  Return DialogResult.OK
+                                              End Function
+    End Sub
+
     ''' <summary>Presses function key n in the dialog.</summary>
     Public Sub SubKey(ByVal intKey As Integer)
         gFrmプリント範囲.subFkey_Press(intKey)
