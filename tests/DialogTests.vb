@@ -74,12 +74,19 @@ Public Class DialogTests
     End Sub
 
     <Fact>
-    Public Sub F13_ChangesTheOperator_AndF1SavesItWithTheCsvFolder()
+    Public Sub F13_ChangesTheOperator_AndF1SavesItWithTheLastCsvFolder()
+        Dim strFolder = Path.Combine(gstrTestPath, "CSV2")
+        Directory.CreateDirectory(strFolder)
         Frmプリント範囲.mFrmプリント範囲.gfncInput = Function(strPrompt) "42"
-        RunProgram(Sub() SubKey(13))
+        RunProgram(Sub()
+                       SubChoose(1, 3, "2026/11/25")
+                       SubSaveAs(Path.Combine(strFolder, "x.csv"))
+                       SubKey(8)
+                       SubKey(13)
+                   End Sub)
         Frmプリント範囲.mFrmプリント範囲.gfncInput = Function(strPrompt) InputBox(strPrompt)
         Dim strSet = File.ReadAllText(gstrAppPath & "/INI/共通初期設定.xml", Text.Encoding.GetEncoding("Shift_JIS"))
         Assert.Contains("<Xml担当者>00042</Xml担当者>", strSet)
-        Assert.Contains("<XmlCSV_WRITE_PATHLast>" & gstrTestPath & "/CSV</XmlCSV_WRITE_PATHLast>", strSet)
+        Assert.Contains("<XmlCSV_WRITE_PATHLast>" & strFolder & "</XmlCSV_WRITE_PATHLast>", strSet)
     End Sub
 End Class
