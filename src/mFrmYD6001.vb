@@ -393,7 +393,7 @@ Public Class mFrmYD6001
     End Sub
     ''' <summary>
     ''' If the file is missing, the default definitions are written to disk and then parsed, so the
-    ''' next start reads from the file. A parse failure shows message 90 and closes the form.
+    ''' next start reads from the file. A parse failure shows message 90 and ends the program.
     ''' Reading and writing both use Shift_JIS, so the Japanese labels round-trip.
     ''' </summary>
     Private Sub subXml_画面定義_Read()
@@ -412,7 +412,7 @@ Public Class mFrmYD6001
                     End If
                 End With
                 objFileStream.Close()
-                Me.Close()
+                End
             End Try
         Else
             subXML_NoFile()
