@@ -24,9 +24,9 @@ CREATE TABLE sitzm  (hiduke int, tenpo int, bunri int, bumon int, siire int, jan
 CREATE TABLE idotz  (hiduke int, tenpo int, bunri int, bumon int, siire int, jan bigint,
                      kosu numeric, dkei numeric);                 -- transfers, in + / out -
 CREATE TABLE urtzm  (hiduke int, tenpo int, bunri int, bumon int, siire int, jan bigint,
-                     urkbn int DEFAULT 1, kosu numeric, urkei numeric, dkei numeric); -- sales
+                     urkbn int DEFAULT 1 CHECK (urkbn IN (1, 2)), kosu numeric, urkei numeric, dkei numeric); -- sales
 CREATE TABLE rosu   (hiduke int, tenpo int, bunri int, bumon int, siire int, jan bigint,
-                     roskbn int, kosu numeric, dkei numeric);     -- loss, stored negative
+                     roskbn int CHECK (roskbn BETWEEN 1 AND 3), kosu numeric, dkei numeric); -- loss, stored negative
 CREATE TABLE keihi  (hiduke int, tenpo int, frkubn int, ukei numeric);           -- expenses
 CREATE INDEX urtzm_idx_3 ON urtzm (hiduke, tenpo);
 CREATE INDEX sitzm_idx_3 ON sitzm (hiduke, tenpo);
