@@ -89,10 +89,11 @@ Namespace DataDynamics.ActiveReports
         ''' In layout order.
         ''' </summary>
         Public ReadOnly Property Controls As New List(Of ARControl)
-        Friend mReport As ActiveReport
 
+        ''' <summary>
+        ''' The stand-in viewer shows no bookmarks.
+        ''' </summary>
         Public Sub AddBookmark(ByVal text As String)
-            mReport.Document.Bookmarks.Add(text)
         End Sub
 
         Friend Sub RaiseFormat()
@@ -239,7 +240,6 @@ Namespace DataDynamics.ActiveReports
                 End Select
                 sec.Name = xmlSec.GetAttribute("Name")
                 sec.Height = AttrSng(xmlSec, "Height", 0)
-                sec.mReport = Me
                 For Each xmlCtl As XmlElement In xmlSec.ChildNodes.OfType(Of XmlElement)()
                     sec.Controls.Add(LoadControl(xmlCtl))
                 Next

@@ -45,15 +45,6 @@ Namespace DataDynamics.ActiveReports
         Public ReadOnly Property Items As New List(Of PageItem)
 
         ''' <summary>
-        ''' The texts drawn on the page, in drawing order (hidden controls are not drawn).
-        ''' </summary>
-        Public ReadOnly Property Texts As List(Of String)
-            Get
-                Return Items.Where(Function(itm) itm.Kind = "Text").Select(Function(itm) itm.Text).ToList()
-            End Get
-        End Property
-
-        ''' <summary>
         ''' The text drawn for the named control, or Nothing when it is not on this page (the last
         ''' one when the section is on the page several times).
         ''' </summary>
@@ -123,10 +114,6 @@ Namespace DataDynamics.ActiveReports
         Public Property PageWidth As Single = 11.69F
         Public Property PageHeight As Single = 8.27F
         Public ReadOnly Property Pages As New List(Of Page)
-        ''' <summary>
-        ''' Texts given to Section.AddBookmark, in order.
-        ''' </summary>
-        Public ReadOnly Property Bookmarks As New List(Of String)
 
         ''' <summary>
         ''' Prints the document. The stand-in printer writes the job as

@@ -125,8 +125,9 @@ Namespace Frm集計明細
         End Sub
 
         ''' <summary>
-        ''' Runs the query through gcnnMate and fills gudtOutTable_1; when gblnFrmDisp, in a small
-        ''' progress window whose 中止 stops it (gblnCancel True, gudtOutTable_1 empty).
+        ''' Runs the query through gcnnMate and fills gudtOutTable_1, in a small progress window
+        ''' (every fetch of the program sets gblnFrmDisp) whose 中止 stops it (gblnCancel True,
+        ''' gudtOutTable_1 empty).
         ''' A database error is thrown on.
         ''' </summary>
         Public Shadows Function ShowDialog() As DialogResult
@@ -135,18 +136,14 @@ Namespace Frm集計明細
             mdtbResult = Nothing
             mcmdRun = gcnnMate.Command(fncSQL(), mlstArgs.ToArray())
             Try
-                If gblnFrmDisp Then
-                    subForm_Make()
-                    mthdRun = New Threading.Thread(AddressOf subRun)
-                    mthdRun.IsBackground = True
-                    mthdRun.Start()
-                    mtmrPoll.Start()
-                    MyBase.ShowDialog()
-                    mtmrPoll.Stop()
-                    mthdRun.Join()
-                Else
-                    subRun()
-                End If
+                subForm_Make()
+                mthdRun = New Threading.Thread(AddressOf subRun)
+                mthdRun.IsBackground = True
+                mthdRun.Start()
+                mtmrPoll.Start()
+                MyBase.ShowDialog()
+                mtmrPoll.Stop()
+                mthdRun.Join()
             Finally
                 mcmdRun.Dispose()
             End Try
@@ -302,8 +299,6 @@ Namespace Frm集計明細
             If gPara取得(54).blnGetFlag Then lstRows.Add(fncRows("urtzm", 4, "URIALL", "t.kosu", "t.dkei", "t.urkei", "", strPeriod & strW))
             If gPara取得(3).blnGetFlag Then lstRows.Add(fncRows("rosu", 0, "ZAI_R", "t.kosu", "t.dkei", "0", "", strPeriod & strW))
             If gPara取得(57).blnGetFlag Then lstRows.Add(fncRows("keihi", 0, "KEIHI", "0", "0", "t.ukei", "", strPeriod & strKeihiW))
-            If lstRows.Count = 0 Then lstRows.Add("SELECT ''::text AS m, 0 AS tengyo, 0 AS tenpo, 0 AS bunri, 0 AS bumon, 0 AS siire," &
-                                                  " 0::bigint AS jan, 0 AS frkubn, 0 AS kosu, 0 AS dkei, 0 AS urkei WHERE false")
 
             ' the group columns by level, then the measures asked for
             Dim lstLevel As New List(Of Integer)
@@ -323,16 +318,10 @@ Namespace Frm集計明細
                                 " ELSE 0 END), 0)::numeric AS """ & mudtOut(intI, 2) & """")
                 End If
             Next
-            If lstCols.Count = 0 Then lstCols.Add("count(*) AS ""CNT""")
 
-            Dim strSQL As String = strWith & " SELECT " & String.Join(", ", lstCols) &
-                                   " FROM (" & String.Join(" UNION ALL ", lstRows) & ") r"
-            If lstGroup.Count > 0 Then
-                strSQL &= " GROUP BY " & String.Join(", ", lstGroup) & " ORDER BY " & String.Join(", ", lstGroup)
-            Else
-                strSQL &= " HAVING count(*) > 0"
-            End If
-            Return strSQL
+            Return strWith & " SELECT " & String.Join(", ", lstCols) &
+                   " FROM (" & String.Join(" UNION ALL ", lstRows) & ") r" &
+                   " GROUP BY " & String.Join(", ", lstGroup) & " ORDER BY " & String.Join(", ", lstGroup)
         End Function
 
         Private Function fncAsked(ByVal strTag As String) As Boolean

@@ -83,10 +83,7 @@ Namespace clsSNAME
         Public mintKAISYA As Integer
         Public mintMAIN As Integer
         Public mlngSUB As Long
-        Public mstrNM As String
-        Public mstrNM2 As String
         Public mdecVALUE1 As Decimal
-        Public mdecVALUE2 As Decimal
     End Structure
 
     Public Class mclsSNAME
@@ -101,13 +98,10 @@ Namespace clsSNAME
         ''' <summary>Reads the entry KAISYA/MAIN/SUB of mudtSNAME(0); False when there is none.</summary>
         Public Function fncその他名_get() As Boolean
             With mudtSNAME(0)
-                Dim dtb = mcnnMate.Table("SELECT nm, nm2, value1, value2 FROM sname WHERE kaisya = @p0 AND main = @p1 AND sub = @p2",
+                Dim dtb = mcnnMate.Table("SELECT value1 FROM sname WHERE kaisya = @p0 AND main = @p1 AND sub = @p2",
                                          .mintKAISYA, .mintMAIN, .mlngSUB)
                 If dtb.Rows.Count = 0 Then Return False
-                .mstrNM = dtb.Rows(0)("nm")
-                .mstrNM2 = dtb.Rows(0)("nm2")
                 .mdecVALUE1 = dtb.Rows(0)("value1")
-                .mdecVALUE2 = dtb.Rows(0)("value2")
             End With
             Return True
         End Function

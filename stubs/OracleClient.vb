@@ -5,16 +5,7 @@ Imports Npgsql
 
 Namespace System.Data.OracleClient
     Public Class OracleConnection
-        Implements IDisposable
-
         Friend ReadOnly mcnnPg As New NpgsqlConnection
-
-        Public Sub New()
-        End Sub
-
-        Public Sub New(ByVal strConnect As String)
-            ConnectionString = strConnect
-        End Sub
 
         Public Property ConnectionString As String
             Get
@@ -37,10 +28,6 @@ Namespace System.Data.OracleClient
 
         Public Sub Close()
             mcnnPg.Close()
-        End Sub
-
-        Public Sub Dispose() Implements IDisposable.Dispose
-            mcnnPg.Dispose()
         End Sub
 
         ''' <summary>A command whose values go in as parameters @p0, @p1, ...</summary>

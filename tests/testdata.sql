@@ -11,7 +11,7 @@ INSERT INTO tenpo VALUES (1, 11, '本店食品', 1), (1, 12, '本店衣料', 1),
 INSERT INTO bunri VALUES (1, 1, '食品'), (1, 2, '衣料');
 INSERT INTO bumon VALUES (1, 101, '菓子', 1), (1, 102, '飲料', 1), (1, 201, '紳士', 2);
 INSERT INTO siire VALUES (1, 5001, '東京食品'), (1, 5002, '大阪衣料');
-INSERT INTO tanto VALUES (1, 1, '山田', 1), (1, 42, '鈴木', 2);
+INSERT INTO tanto VALUES (1, 1, '山田'), (1, 42, '鈴木');
 -- 4900000000042 is sold but missing from the product master
 INSERT INTO syohn VALUES (1, 0, 4900000000011, 'チョコ', 150, 100), (1, 0, 4900000000028, 'お茶', 120, 80),
   (1, 0, 4900000000035, 'シャツ', 3000, 1800);

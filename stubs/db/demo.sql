@@ -39,7 +39,7 @@ INSERT INTO bumon VALUES (1, 101, '菓子', 1), (1, 102, '飲料', 1), (1, 201, 
 INSERT INTO siire VALUES (1, 1001, '山川製菓'), (1, 1002, '海野飲料'), (1, 2001, '森衣料'), (1, 3001, '田中商事');
 INSERT INTO maker VALUES (1, 1, '山川'), (1, 2, '海野'), (1, 3, 'モリ');
 INSERT INTO kisetu VALUES (1, 1, '春'), (1, 2, '夏'), (1, 3, '秋'), (1, 4, '冬'), (1, 9, '通年');
-INSERT INTO tanto VALUES (1, 1, '山田', 9), (1, 2, '佐藤', 0), (1, 3, '鈴木', 0);
+INSERT INTO tanto VALUES (1, 1, '山田'), (1, 2, '佐藤'), (1, 3, '鈴木');
 
 -- products and where they are sold (部署 11/21 食品+雑貨, 12/22 衣料, 31 all)
 CREATE TEMP TABLE p (jan bigint, nm text, bunri int, bumon int, siire int, ukin numeric, dkin numeric);

@@ -12,7 +12,7 @@ CREATE TABLE bumon  (kaisya int, bumon int, nm text, bunri int, PRIMARY KEY (kai
 CREATE TABLE siire  (kaisya int, siire int, nm text, PRIMARY KEY (kaisya, siire));
 CREATE TABLE maker  (kaisya int, maker bigint, nm text, PRIMARY KEY (kaisya, maker));
 CREATE TABLE kisetu (kaisya int, kisetu int, nm text, PRIMARY KEY (kaisya, kisetu));
-CREATE TABLE tanto  (kaisya int, tanto int, nm text, level int DEFAULT 0, PRIMARY KEY (kaisya, tanto));
+CREATE TABLE tanto  (kaisya int, tanto int, nm text, PRIMARY KEY (kaisya, tanto));
 -- products: tenpo 0 holds the company-wide row; other rows are held per 部署 (SNAME 999/40 = 1)
 CREATE TABLE syohn  (kaisya int, tenpo int, jan bigint, nm text, ukin numeric, dkin numeric,
                      PRIMARY KEY (kaisya, tenpo, jan));
@@ -20,7 +20,7 @@ CREATE TABLE syohn  (kaisya int, tenpo int, jan bigint, nm text, ukin numeric, d
 CREATE TABLE zaiko  (hiduke int, tenpo int, bunri int, bumon int, siire int, jan bigint,
                      kosu numeric, dkei numeric);                 -- stock at the start of hiduke
 CREATE TABLE sitzm  (hiduke int, tenpo int, bunri int, bumon int, siire int, jan bigint,
-                     sikbn int DEFAULT 1, kosu numeric, dkei numeric);            -- purchases
+                     kosu numeric, dkei numeric);                 -- purchases
 CREATE TABLE idotz  (hiduke int, tenpo int, bunri int, bumon int, siire int, jan bigint,
                      kosu numeric, dkei numeric);                 -- transfers, in + / out -
 CREATE TABLE urtzm  (hiduke int, tenpo int, bunri int, bumon int, siire int, jan bigint,
