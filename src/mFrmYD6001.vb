@@ -205,7 +205,7 @@ Public Class mFrmYD6001
     '****        表示後処理※初期処理OnLoadが終わり          ****
     '**************************************************************
     Private Sub FrmYD6001_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
-        ' This form is a small disabled host. The range dialog carries the whole UI and runs
+        ' This form is a small host. The range dialog carries the whole UI and runs
         ' modally, and when it closes, Me.Close below ends this form. The handlers attach here,
         ' after Load has built the definitions they use.
         With gFrmプリント範囲
