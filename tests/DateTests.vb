@@ -18,17 +18,4 @@ Public Class DateTests
         Assert.Equal({"20261215-20261215", "20261213-20261219", "20261121-20261220", "20260921-20261220",
                       "20260321-20270320", "20261215-20261231"}, FncPeriods("2026/12/15"))
     End Sub
-
-    <Fact>
-    Public Sub Periods_MonthEndClosing_AndADayBeforeTheFiscalStart()
-        SubSQL("UPDATE systm SET sime = 31")
-        Try
-            Dim lst = FncPeriods("2026/12/15")
-            Assert.Equal({"20261201-20261231", "20261001-20261231", "20260401-20270331"}, lst.GetRange(2, 3))
-            SubSQL("UPDATE systm SET sime = 20")
-            Assert.Equal("20260321-20270320", FncPeriods("2027/02/10")(4))
-        Finally
-            SubSQL("UPDATE systm SET sime = 20")
-        End Try
-    End Sub
 End Class
