@@ -54,10 +54,7 @@ Public Class DialogTests
     <Fact>
     Public Sub StoreList_ReachesTheFetchAsTheTickedCodes()
         Dim lstItems As New List(Of Long)
-        RunProgram(Sub() Return)
-        Dim strDef = gstrAppPath & "/INI/YD6001_データ報告書.xml"
-        Dim objSJIS = Text.Encoding.GetEncoding("Shift_JIS")
-        File.WriteAllText(strDef, File.ReadAllText(strDef, objSJIS).Replace("部署*: 　　　  ,0001,", "部署*: 　　　  ,0010,"), objSJIS)
+        SubDefinition("部署*: 　　　  ,0001,", "部署*: 　　　  ,0010,")
         RunProgram(Sub()
                        SubChoose(2, 3, "2026/11/25")
                        ' Rbn1Chg sets the flag of a shown range to 1; the definition's 10 is put back.

@@ -163,6 +163,14 @@ Public Module TestProgram
                                               End Function
     End Sub
 
+    ''' <summary>Writes the program's default screen definition with strOld replaced by strNew.</summary>
+    Public Sub SubDefinition(ByVal strOld As String, ByVal strNew As String)
+        RunProgram(Sub() Return)
+        Dim strDef = gstrAppPath & "/INI/YD6001_データ報告書.xml"
+        Dim objSJIS = Text.Encoding.GetEncoding("Shift_JIS")
+        File.WriteAllText(strDef, File.ReadAllText(strDef, objSJIS).Replace(strOld, strNew), objSJIS)
+    End Sub
+
     ''' <summary>Presses function key n in the dialog.</summary>
     Public Sub SubKey(ByVal intKey As Integer)
         gFrmプリント範囲.subFkey_Press(intKey)
