@@ -799,7 +799,7 @@ Public Class RptYD6001A_Out
                             dtbTitle.Rows.Add(drowTitle)
                         End If
                         If .gudt項目Data(i).mintFlag = 10 _
-                        Or .gudt項目Data(i).mintFlag = 10 Then
+                        Or .gudt項目Data(i).mintFlag = 11 Then
 
                             intJ = intJ + 1
                             drowTitle = dtbTitle.NewRow

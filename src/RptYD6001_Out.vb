@@ -867,7 +867,7 @@ Public Class RptYD6001_Out
                             dtbTitle.Rows.Add(tmpDataRow)
                         End If
 
-                        If .gudt項目Data(intI).mintFlag = 10 Or .gudt項目Data(intI).mintFlag = 10 Then
+                        If .gudt項目Data(intI).mintFlag = 10 Or .gudt項目Data(intI).mintFlag = 11 Then
                             intJ = intJ + 1
                             tmpDataRow = dtbTitle.NewRow()
                             tmpDataRow.Item("POSY") = .gudt項目Data(intI).mintPosY

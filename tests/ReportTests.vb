@@ -1,15 +1,19 @@
 Public Class ReportTests
-    ''' <summary>F5 with the report period of the tests; the previewed document, or Nothing when none showed.</summary>
-    Private Function FncPreview(ByVal intType As Integer, Optional ByVal strFrom As String = "2026/11/25") As DataDynamics.ActiveReports.Document
+    ''' <summary>
+    ''' F5 with the report period of the tests; the previewed document, or Nothing when none showed.
+    ''' actSet runs after the choice, on the screen definition the test wrote.
+    ''' </summary>
+    Private Function FncPreview(ByVal intType As Integer, Optional ByVal strFrom As String = "2026/11/25", Optional ByVal actSet As Action = Nothing) As DataDynamics.ActiveReports.Document
         Dim doc As DataDynamics.ActiveReports.Document = Nothing
         RunProgram(Sub()
                        SubChoose(intType, 3, strFrom)
+                       If actSet IsNot Nothing Then actSet()
                        gdicAnswer("mFrmRptPrint") = Sub(frm)
                                                         doc = CType(frm, mFrmRptPrint).mDocument
                                                         frm.Close()
                                                     End Sub
                        SubKey(5)
-                   End Sub)
+                   End Sub, blnKeepDefinition:=actSet IsNot Nothing)
         Return doc
     End Function
 
@@ -36,6 +40,17 @@ Public Class ReportTests
         Assert.Contains("チョコ", lstNames)
         Assert.Equal("150", FncTexts(doc, "Detail", "Label8")(lstNames.IndexOf("チョコ")))
         Assert.Equal("", lstNames(FncTexts(doc, "Detail", "lblJAN").IndexOf("4900000000042")))
+    End Sub
+
+    <Fact>
+    Public Sub Type6Preview_StoresChosenFromTheList_PrintAsFreeSelection()
+        SubDefinition("部署*: 　　　  ,0001,", "部署*: 　　　  ,0011,")
+        Dim doc = FncPreview(6, actSet:=Sub()
+                                            ' Rbn1Chg sets the flag of a shown range to 1; the definition's 11 is put back.
+                                            gudt項目Data(1).mintFlag = 11
+                                            gFrmプリント範囲.gFrm店舗選択.SetItemChecked(0, True)
+                                        End Sub)
+        Assert.Contains(doc.Pages(0).Items, Function(i) i.Section = "GrpHKey" AndAlso i.Text = "自由選択")
     End Sub
 
     <Fact>
