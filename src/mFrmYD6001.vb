@@ -1613,8 +1613,8 @@ Public Class mFrmYD6001
 
                         ' The last two type 6 columns are EZAIKO minus ROSU, then ROSU. With
                         ' EZAIKO 830 and ROSU −20 they are 850 and −20.
-                        strData = strData + Format(CDec(rowData("EZAIKO")) - CDec(rowData("ROSU")), "#,##0") + ","
-                        strData = strData + Format(CDec(rowData("ROSU")), "#,##0") + ","
+                        strData = strData + Format(CDec(rowData("EZAIKO")) - CDec(rowData("ROSU")), "#0") + ","
+                        strData = strData + Format(CDec(rowData("ROSU")), "#0") + ","
 
                     Case 7
                         '単品別(金額)

@@ -29,6 +29,12 @@ Public Class CsvTests
     End Sub
 
     <Fact>
+    Public Sub Type6_StockInTheThousands_StaysInItsColumns()
+        Dim strLines = FncCsv(Sub() SubChoose(6, 3, "2030/01/25"))
+        Assert.Contains("1,本店,11,本店食品,5001,東京食品,4900000000011,チョコ,150,100,0,71,1000,0,1071,1071,0,", strLines)
+    End Sub
+
+    <Fact>
     Public Sub Type3_AllBoxes_WriteStoreAndAllStoreTotals()
         Dim strLines = FncCsv(Sub()
                                   SubChoose(3, 3, "2026/11/25")
