@@ -2079,6 +2079,7 @@ Public Class mFrmYD6001
                 Case 17
                     Dim frmD As New FrmYD6001_設定
                     frmD.ShowDialog()
+                    frmD.Dispose()
                     frmD = Nothing
                     .CntFP.cntsubFP_Disp(1)
                 Case 1
@@ -2096,6 +2097,7 @@ Public Class mFrmYD6001
                         If Fncデータ取得実行() = True Then
                             gintPrintType = 1
                             objRpt.ShowDialog()
+                            objRpt.Dispose()
                             objRpt = Nothing
                         End If
                     End If
@@ -2112,6 +2114,7 @@ Public Class mFrmYD6001
                             gFrmプリント範囲.CntFP.cntsubFP_Disp(5)
                             gFrmプリント範囲.CntFP.Refresh()
                             objRpt.ShowDialog()
+                            objRpt.Dispose()
                             objRpt = Nothing
                             With gobjCommDB
                                 If .FncGET_MSG(25, 25) Then
@@ -2137,6 +2140,7 @@ Public Class mFrmYD6001
                             If intREt = 0 Then
                                 gintPrintType = 3
                                 objRpt.ShowDialog()
+                                objRpt.Dispose()
                                 objRpt = Nothing
                             End If
                         Else
