@@ -21,7 +21,7 @@ Public Class RptYD6001A_Out
     ''' The row count is taken once, when the report instance is created. Rows added to gdtbMain
     ''' after that are not fetched.
     ''' </summary>
-    Dim mintDitailMax As Integer = gdtbMain.Rows.Count       'データテーブルの行数
+    Dim mintDetailMax As Integer = gdtbMain.Rows.Count       'データテーブルの行数
     Dim Row As DataRow
     Dim intTENPO As Integer
     Dim intBUSYO As Integer
@@ -118,7 +118,7 @@ Public Class RptYD6001A_Out
 
         ' Moving past the last row ends the report. An empty gdtbMain ends it on the first fetch
         ' with no details.
-        If mintI > mintDitailMax - 1 Then
+        If mintI > mintDetailMax - 1 Then
             eArgs.EOF = True
             Exit Sub
         End If
@@ -259,34 +259,34 @@ Public Class RptYD6001A_Out
     Private Sub GrpFKey_Format(ByVal sender As Object, ByVal e As System.EventArgs) Handles GrpFKey.Format
         '小計の処理
 
-        Dim decURURRIKEI As Decimal
-        Dim decNUDKIN As Decimal
+        Dim decURKEI As Decimal
+        Dim decUDKEI As Decimal
         Dim decSORI As Decimal
 
         ' Footer totals are read back from their printed text. CDec accepts thousands separators
         ' but throws on empty or non-numeric text, so these boxes must always hold a number when
         ' the footer formats.
-        decURURRIKEI = CDec(txtURKEI.Text)
-        decNUDKIN = CDec(txtUDKEI.Text)
+        decURKEI = CDec(txtURKEI.Text)
+        decUDKEI = CDec(txtUDKEI.Text)
         decSORI = CDec(txtSORI.Text)
 
         '売価のみ計算
         Select Case gintRbn1_Type
             Case 7
                 ' % 原価
-                If decURURRIKEI < 1 Or decNUDKIN < 1 Then
+                If decURKEI < 1 Or decUDKEI < 1 Then
                     txtGENKAR.Text = ""
                 Else
                     ' Ratio of the totals, multiplied by 100 by the "%" format character. UDKEI
                     ' 150,000 over URKEI 200,000 gives 0.75, printed as "75.0%".
-                    txtGENKAR.Text = Format(CDec(decNUDKIN) / CDec(decURURRIKEI), "#,##0.0%")
+                    txtGENKAR.Text = Format(CDec(decUDKEI) / CDec(decURKEI), "#,##0.0%")
                 End If
 
                 '% 粗利
-                If decURURRIKEI < 1 Or decSORI < 1 Then
+                If decURKEI < 1 Or decSORI < 1 Then
                     txtSORIR.Text = ""
                 Else
-                    txtSORIR.Text = Format(CDec(decSORI) / CDec(decURURRIKEI), "#,##0.0%")
+                    txtSORIR.Text = Format(CDec(decSORI) / CDec(decURKEI), "#,##0.0%")
                 End If
         End Select
     End Sub
@@ -550,7 +550,7 @@ Public Class RptYD6001A_Out
         Dim intJ As Integer
 
         '初期化
-        subdtbTilet_New_Set(dtbTitle)
+        subdtbTitle_New_Set(dtbTitle)
         ' Starts at -1 so that, after storing, intJ equals the last row index (row count minus 1).
         ' Sub検索条件設定 uses it as its loop end, and an empty table leaves -1, which runs no
         ' iteration.
@@ -743,7 +743,7 @@ Public Class RptYD6001A_Out
     ''' are never set shows no To part. Columns are added, so this must run once on a fresh table;
     ''' adding an existing column name throws DuplicateNameException.
     ''' </summary>
-    Private Sub subdtbTilet_New_Set(ByRef dtbtitle As DataTable)
+    Private Sub subdtbTitle_New_Set(ByRef dtbtitle As DataTable)
         '変数の設定
         dtbtitle.Clear()
 

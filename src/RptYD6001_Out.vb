@@ -17,7 +17,7 @@ Public Class RptYD6001_Out
     ''' Index into gdtbMain of the next row FetchData will hand over.
     ''' </summary>
     Dim mintI As Integer                                '処理カウンタ
-    Private mintDitailMax As Integer
+    Private mintDetailMax As Integer
 
     Private Row As DataRow
 
@@ -35,7 +35,7 @@ Public Class RptYD6001_Out
         ' The row count is taken once, when the report is built. Rows added to gdtbMain later
         ' are not fetched, and removing rows before printing would make Rows(mintI) go out of
         ' range.
-        mintDitailMax = gdtbMain.Rows.Count
+        mintDetailMax = gdtbMain.Rows.Count
 
         ' All sections are cleared first, then InitializeReport assigns them again from the
         ' loaded layout. The Handles clauses for Detail and GrpFKey hook up when these
@@ -312,7 +312,7 @@ Public Class RptYD6001_Out
         ' mintI is the index of the next row to hand over. Once it reaches the row count taken
         ' in New, the report ends. An empty table ends on the first fetch, so no detail row
         ' prints.
-        If mintI > mintDitailMax - 1 Then
+        If mintI > mintDetailMax - 1 Then
             '行数が出力件数を超えた場合
             eArgs.EOF = True
         Else
@@ -669,7 +669,7 @@ Public Class RptYD6001_Out
         strDATASORT = " POSY "
 
         'タイトル設定用データーテーブル作成
-        Call subdtbTilet_New_Set(dtbTitle)
+        Call subdtbTitle_New_Set(dtbTitle)
         ' -1 means the table is empty. Sub検索条件格納 adds one for each row it appends, so
         ' afterwards this holds the last valid row index. With three rows it ends at 2, and
         ' with none it stays -1 and no label is filled.
@@ -814,7 +814,7 @@ Public Class RptYD6001_Out
     ''' Clear removes rows but keeps columns. Calling this again on a table that already has
     ''' these columns throws on the duplicate column name, so it expects a new table.
     ''' </summary>
-    Private Sub subdtbTilet_New_Set(ByRef dtbtitle As DataTable)
+    Private Sub subdtbTitle_New_Set(ByRef dtbtitle As DataTable)
         dtbtitle.Clear()                                              'データテーブルのクリア
         dtbtitle.Columns.Add("NAME", GetType(System.String))
         dtbtitle.Columns.Add("POSY", GetType(System.Int32))

@@ -35,7 +35,7 @@ Public Class mFrmYD6001
     ''' <summary>
     ''' Set once the season selection list has been loaded.
     ''' </summary>
-    Dim mblnkisetFree_Get As Boolean = False
+    Dim mblnKisetuFree_Get As Boolean = False
     '**************************************************************
     '****             終了処理                                 ****
     '**************************************************************
@@ -1262,11 +1262,11 @@ Public Class mFrmYD6001
             With gFrmプリント範囲
                 Select Case e
                     Case 105
-                        If mblnkisetFree_Get = True Then
+                        If mblnKisetuFree_Get = True Then
 
                         Else
                             .Sub季節自由選択()
-                            mblnkisetFree_Get = True
+                            mblnKisetuFree_Get = True
                         End If
                 End Select
             End With
@@ -2068,7 +2068,7 @@ Public Class mFrmYD6001
     ''' </summary>
     Private Sub gFrmプリント範囲_Out(ByVal e As Integer)
         Dim objRpt As New mFrmRptPrint
-        Dim intREt As Integer
+        Dim intRet As Integer
         With gFrmプリント範囲
             .CntFP.mcntFPintPbar(0) = 20
             .CntFP.mcntFPintPbar(1) = 0
@@ -2136,8 +2136,8 @@ Public Class mFrmYD6001
                             End With
                             gFrmプリント範囲.CntFP.cntsubFP_Disp(5)
                             ' The PDF report opens only when the save dialog returns status 0.
-                            intREt = subPDFFile_Out()
-                            If intREt = 0 Then
+                            intRet = subPDFFile_Out()
+                            If intRet = 0 Then
                                 gintPrintType = 3
                                 objRpt.ShowDialog()
                                 objRpt.Dispose()
