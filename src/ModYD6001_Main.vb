@@ -513,7 +513,7 @@ Module ModYD6001_Main
     ''' gdecJAN_Dkin.
     ''' </summary>
     Public Sub SubSyohn_Get(ByVal intTenpo As Integer, ByVal lngJAN As Long)
-        Dim objObject As Object() = New Object(1) {}
+        Dim objKey As Object() = New Object(1) {}
         Dim drRow As DataRow
 
         ' The results are cleared first so that a product that is not found leaves an empty
@@ -522,11 +522,11 @@ Module ModYD6001_Main
         gdecJAN_Ukin = 0
         gdecJAN_Dkin = 0
 
-        objObject(0) = intTenpo
-        objObject(1) = lngJAN
+        objKey(0) = intTenpo
+        objKey(1) = lngJAN
         ' Rows.Find needs gdtbSyohn_H to have a two-column primary key of TENPO then JAN, in
         ' that order, or it throws; the key array is reused for every lookup below.
-        drRow = gdtbSyohn_H.Rows.Find(objObject)
+        drRow = gdtbSyohn_H.Rows.Find(objKey)
 
         '検索　パスがない
         If drRow Is Nothing Then
@@ -547,9 +547,9 @@ Module ModYD6001_Main
                     ' 99999 is the shared row key for a product, filled from the same fetch as
                     ' the store row. An existing 99999 row is kept as it is, so its values can
                     ' differ from the ones just loaded.
-                    objObject(0) = 99999
-                    objObject(1) = lngJAN
-                    drRow = gdtbSyohn_H.Rows.Find(objObject)
+                    objKey(0) = 99999
+                    objKey(1) = lngJAN
+                    drRow = gdtbSyohn_H.Rows.Find(objKey)
 
                     If drRow Is Nothing Then
                         drRow = gdtbSyohn_H.NewRow
@@ -565,9 +565,9 @@ Module ModYD6001_Main
                     ' call with store 12 and a new JAN adds two rows, (99999, JAN) and (12,
                     ' JAN).
                     If intTenpo < 99999 Then
-                        objObject(0) = intTenpo
-                        objObject(1) = lngJAN
-                        drRow = gdtbSyohn_H.Rows.Find(objObject)
+                        objKey(0) = intTenpo
+                        objKey(1) = lngJAN
+                        drRow = gdtbSyohn_H.Rows.Find(objKey)
 
                         If drRow Is Nothing Then
                             drRow = gdtbSyohn_H.NewRow

@@ -546,7 +546,7 @@ Public Class RptYD6001A_Out
         Dim strSORT As String = " POSY "            'ヘッダーのソート
         Dim dtbTitle As New DataTable               'ヘッダーテーブル
         Dim dtbTitle_SORT As DataTable              'ヘッダーテーブルソート用
-        Dim intRow As DataRowView
+        Dim drvTitle As DataRowView
         Dim intJ As Integer
 
         '初期化
@@ -570,9 +570,9 @@ Public Class RptYD6001A_Out
             .Sort = strSORT
 
             ' Iterating the view after Sort is set yields the rows in ascending POSY order.
-            For Each intRow In dtbTitle.DefaultView
+            For Each drvTitle In dtbTitle.DefaultView
                 '一旦テーブルコピー
-                dtbTitle_SORT.ImportRow(intRow.Row)
+                dtbTitle_SORT.ImportRow(drvTitle.Row)
             Next
             dtbTitle.Clear()
             dtbTitle = dtbTitle_SORT

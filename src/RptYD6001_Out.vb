@@ -686,8 +686,8 @@ Public Class RptYD6001_Out
         ' 10 row lands in lbl1.
         dtbTitleSort = dtbTitle.Clone
         dvwTitle.Sort = strDATASORT
-        For Each mrow As DataRowView In dvwTitle
-            dtbTitleSort.ImportRow(mrow.Row)
+        For Each drvTitle As DataRowView In dvwTitle
+            dtbTitleSort.ImportRow(drvTitle.Row)
         Next
         dtbTitle.Clear()
         dtbTitle = dtbTitleSort

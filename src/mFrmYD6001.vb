@@ -702,10 +702,10 @@ Public Class mFrmYD6001
     ''' ignored.
     ''' </summary>
     Private Sub subＣｏｍｍａｎｄ項目定義変換処理(ByVal strData() As String)
-        Dim lngI As Integer
+        Dim intI As Integer
 
-        For lngI = 0 To strData.GetUpperBound(0)
-            Select Case lngI
+        For intI = 0 To strData.GetUpperBound(0)
+            Select Case intI
                 Case 0
                     'TitleCommand
                     gudtCommandData(1).mstrConnand = strData(0)
@@ -1511,15 +1511,15 @@ Public Class mFrmYD6001
         ' The result stays True unless a row write fails.
         fncCSV_Write_Item = True
 
-        Dim lngN As Integer
-        lngN = gdtbMain.Rows.Count
+        Dim intMax As Integer
+        intMax = gdtbMain.Rows.Count
         With gFrmプリント範囲
             ' The progress maximum is the row count minus 1. Zero rows never get here, because the
             ' fetch rejects empty results.
-            .CntFP.mcntFPintPbar(0) = lngN - 1
+            .CntFP.mcntFPintPbar(0) = intMax - 1
             .CntFP.mcntFPintPbar(1) = 0
 
-            For intI = 0 To lngN - 1
+            For intI = 0 To intMax - 1
                 .CntFP.mcntFPintPbar(1) = intI
                 .CntFP.cntsubFP_Disp(6)
                 .CntFP.Refresh()
@@ -1926,11 +1926,11 @@ Public Class mFrmYD6001
     ''' </summary>
     Private Sub subMain_Update_KEIHI(ByVal rowFIND As DataRow, ByVal dROW As DataRow)
         Dim rowF As DataRow
-        Dim strKey(0) As Object
+        Dim objKey(0) As Object
         Dim intKBN As Integer
         intKBN = dROW("GFRKUBN")
-        strKey(0) = intKBN
-        rowF = gdtbSNAME.Rows.Find(strKey)
+        objKey(0) = intKBN
+        rowF = gdtbSNAME.Rows.Find(objKey)
         If rowF Is Nothing Then
 
         Else
@@ -2282,8 +2282,8 @@ Public Class mFrmYD6001
                 Else
                     If CLng(gFrmプリント範囲.txt部門From.Text) = 0 And CLng(gFrmプリント範囲.txt部門To.Text) >= 9999 Then
                         ' The jump only skips the rest of the 部門 block. The 仕入先 and item 17 blocks
-                        ' still run, and Loop3 does the same for 仕入先.
-                        GoTo Loop2
+                        ' still run, and the jump to 仕入先_End does the same for 仕入先.
+                        GoTo 部門_End
                     Else
                         .gPara基本(6).blnWhereFlag = True
                         If gudt項目Data(6).mintToTxtFlag = 1 Then
@@ -2298,7 +2298,7 @@ Public Class mFrmYD6001
                     End If
                 End If
             End If
-        Loop2:
+        部門_End:
             If gudt項目Data(7).mintFlag <> 0 Then
                 If gudt項目Data(7).mintFlag = 10 _
                     Or gudt項目Data(7).mintFlag = 11 Then
@@ -2307,7 +2307,7 @@ Public Class mFrmYD6001
 
                 Else
                     If CLng(gFrmプリント範囲.txt仕入先From.Text) = 0 And CLng(gFrmプリント範囲.txt仕入先To.Text) >= 999999 Then
-                        GoTo Loop3
+                        GoTo 仕入先_End
                     Else
                         .gPara基本(7).blnWhereFlag = True
                         If gudt項目Data(7).mintToTxtFlag = 1 Then
@@ -2321,7 +2321,7 @@ Public Class mFrmYD6001
                     End If
                 End If
             End If
-        Loop3:
+        仕入先_End:
             If gudt項目Data(17).mintFlag = 1 Then
                 If CLng(gFrmプリント範囲.txtカラーFrom.Text) = 0 And CLng(gFrmプリント範囲.txtカラーTo.Text) >= 99999 Then
 
@@ -2518,10 +2518,10 @@ Public Class mFrmYD6001
     ''' figures. The progress bar steps from 1 to 7.
     ''' </summary>
     Private Function Fncデータ取得実行() As Boolean
-        Dim fncDataStart As Boolean = True
+        Dim blnDataStart As Boolean = True
 
-        Dim strWork As String = " TENPO , BUSYO , SUB , ITEM "
-        Dim strORDER As String
+        Dim strSORT As String = " TENPO , BUSYO , SUB , ITEM "
+        Dim strSQL As String
         Dim dtbW As DataTable
         Dim dtvW As DataView
         Dim drvW As DataRowView
@@ -2548,7 +2548,7 @@ Public Class mFrmYD6001
             Call subDate_SET()
 
             '----------------------
-            strORDER = ""
+            strSQL = ""
             ' Expense classes (MAIN 51) are loaded before the fetches because subMain_Update_KEIHI
             ' reads them during the expense merge.
             With gobjSNAME
@@ -2556,8 +2556,8 @@ Public Class mFrmYD6001
                 .mudtSNAME(0).mintKAISYA = gintIni会社
                 .mudtSNAME(0).mintMAIN = 51
                 .mudtSNAME(0).mlngSUB = 0
-                strORDER = .fncSNAME_Select
-                .FncSQL_DataTable_Get(gdtbSNAME, strORDER)
+                strSQL = .fncSNAME_Select
+                .FncSQL_DataTable_Get(gdtbSNAME, strSQL)
             End With
 
             '------------------------------------
@@ -2566,20 +2566,20 @@ Public Class mFrmYD6001
             ' gdtbMain was cleared just above, so figures never carry over from a previous run.
             ' Each step runs only if every earlier one succeeded. A cancel in any gFrm集計明細 dialog
             ' stops the chain, and nothing is output.
-            If fncDataStart = True Then
+            If blnDataStart = True Then
                 .CntFP.mcntFPintPbar(1) = 2
                 .CntFP.cntsubFP_Disp(6)
                 .CntFP.Refresh()
-                fncDataStart = FncData_Get_初期在庫()
+                blnDataStart = FncData_Get_初期在庫()
             End If
 
-            If fncDataStart = True Then
+            If blnDataStart = True Then
                 .CntFP.mcntFPintPbar(1) = 3
                 .CntFP.cntsubFP_Disp(6)
                 .CntFP.Refresh()
-                fncDataStart = FncData_Get_期間()
+                blnDataStart = FncData_Get_期間()
             End If
-            If fncDataStart = True Then
+            If blnDataStart = True Then
                 .CntFP.mcntFPintPbar(1) = 4
                 .CntFP.cntsubFP_Disp(6)
                 .CntFP.Refresh()
@@ -2587,11 +2587,11 @@ Public Class mFrmYD6001
                 ' KANRI stay 0.
                 Select Case gintRbn1_Type
                     Case 1, 2
-                        fncDataStart = FncData_Get_経費()
+                        blnDataStart = FncData_Get_経費()
                 End Select
             End If
 
-            If fncDataStart = True Then
+            If blnDataStart = True Then
                 .CntFP.mcntFPintPbar(1) = 5
                 .CntFP.cntsubFP_Disp(6)
                 .CntFP.Refresh()
@@ -2603,7 +2603,7 @@ Public Class mFrmYD6001
                 ' Clone copies the schema and primary key but no rows. ImportRow then copies the
                 ' rows in sorted view order, and gdtbMain is replaced by the sorted copy.
                 dtbW = gdtbMain.Clone
-                dtvW.Sort = strWork
+                dtvW.Sort = strSORT
 
                 For Each drvW In dtvW
                     dtbW.ImportRow(drvW.Row)
@@ -2614,14 +2614,14 @@ Public Class mFrmYD6001
 
             End If
 
-            If fncDataStart = True Then
+            If blnDataStart = True Then
                 .CntFP.mcntFPintPbar(1) = 6
                 .CntFP.cntsubFP_Disp(6)
                 .CntFP.Refresh()
                 SubData_内部作成()
 
             End If
-            If fncDataStart = True Then
+            If blnDataStart = True Then
                 .CntFP.mcntFPintPbar(1) = 7
                 .CntFP.cntsubFP_Disp(6)
                 .CntFP.mcntFPstrMsg = ""
@@ -2630,7 +2630,7 @@ Public Class mFrmYD6001
                 ' An empty result shows message 15 and returns False. Preview, print, PDF and CSV
                 ' are therefore never reached with zero rows.
                 If mdecRec_Cnt = 0 Then
-                    fncDataStart = False
+                    blnDataStart = False
                     SubMSG_Display_2(15, 15)        '"該当データなし"
                     .txtカラーFrom.Focus()
                 End If
@@ -2638,7 +2638,7 @@ Public Class mFrmYD6001
 
         End With
 
-        Return fncDataStart
+        Return blnDataStart
     End Function
     ''' <summary>
     ''' Opening stock is fetched with the date filter set to the single day glngDate_S for both
