@@ -394,53 +394,28 @@ Module ModYD6001_Main
     ''' data that form holds.
     ''' </summary>
     Public Function fncTenpo_Nm_Get(ByVal intCd As Integer) As String
-
-        Dim strTenpo As String = ""
-
-        strTenpo = gFrmプリント範囲.fncTenpo_Nm_Get(intCd)
-
-        Return strTenpo
+        Return gFrmプリント範囲.fncTenpo_Nm_Get(intCd)
 
     End Function
 
     Public Function fncBunri_Nm_Get(ByVal intCd As Integer) As String
-
-        Dim strBunri As String = ""
-
-        strBunri = gFrmプリント範囲.fncBunri_Nm_Get(intCd)
-
-        Return strBunri
+        Return gFrmプリント範囲.fncBunri_Nm_Get(intCd)
 
     End Function
 
 
     Public Function fncBumon_Nm_Get(ByVal intCd As Integer) As String
-
-        Dim strBumon As String = ""
-
-        strBumon = gFrmプリント範囲.fncBumon_Nm_Get(intCd)
-
-        Return strBumon
+        Return gFrmプリント範囲.fncBumon_Nm_Get(intCd)
 
     End Function
 
 
     Public Function fncSiire_Nm_Get(ByVal intCd As Integer) As String
-
-        Dim strSiire As String = ""
-
-        strSiire = gFrmプリント範囲.fncSiire_Nm_Get(intCd)
-
-        Return strSiire
+        Return gFrmプリント範囲.fncSiire_Nm_Get(intCd)
 
     End Function
     Public Function fncMaker_Nm_Get(ByVal intCd As Integer) As String
-
-        Dim strMaker As String = ""
-
-        strMaker = gFrmプリント範囲.fncmaker_Nm_Get(intCd)
-
-        Return strMaker
+        Return gFrmプリント範囲.fncmaker_Nm_Get(intCd)
 
     End Function
 
@@ -450,13 +425,8 @@ Module ModYD6001_Main
     ''' code.
     ''' </summary>
     Public Function fncColor_Nm_Get(ByVal intCd As Integer) As String
-
-        Dim strColor As String = ""
         '2008/07/18 Numeric型に変更
-
-        strColor = gFrmプリント範囲.fncColor_Nm_Get(CLng(intCd))
-
-        Return strColor
+        Return gFrmプリント範囲.fncColor_Nm_Get(intCd)
 
     End Function
 
@@ -466,18 +436,11 @@ Module ModYD6001_Main
     ''' </summary>
     Public Sub SubMSG_Display_1(ByVal intMsg1 As Integer, ByVal intMsg2 As Integer)
 
-        Dim objDB As clsCommDB.mclsCommDB
-
-        objDB = gobjCommDB
-
         ' The panel text is replaced only when FncGET_MSG returns True; otherwise the panel
         ' shows its earlier text again.
-        If objDB.FncGET_MSG(intMsg1, intMsg2) = True Then
-            gFrmプリント範囲.CntFP.mcntFPstrMsg = objDB.mstrMsg_1
+        If gobjCommDB.FncGET_MSG(intMsg1, intMsg2) = True Then
+            gFrmプリント範囲.CntFP.mcntFPstrMsg = gobjCommDB.mstrMsg_1
         End If
-
-        ' This clears only the local reference; gobjCommDB itself stays alive for later calls.
-        objDB = Nothing
 
         Call gFrmプリント範囲.CntFP.cntsubFP_Disp(5)
         gFrmプリント範囲.CntFP.Refresh()
@@ -490,18 +453,12 @@ Module ModYD6001_Main
     ''' </summary>
     Public Sub SubMSG_Display_2(ByVal intMsg1 As Integer, ByVal intMsg2 As Integer)
 
-        Dim objDB As clsCommDB.mclsCommDB
-
-        objDB = gobjCommDB
-
-
-        If objDB.FncGET_MSG(intMsg1, intMsg2) = True Then
-            gFrmプリント範囲.CntFP.mcntFPstrMsg = objDB.mstrMsg_1
+        If gobjCommDB.FncGET_MSG(intMsg1, intMsg2) = True Then
+            gFrmプリント範囲.CntFP.mcntFPstrMsg = gobjCommDB.mstrMsg_1
         End If
 
-        MsgBox(objDB.mstrMsg_1)
+        MsgBox(gobjCommDB.mstrMsg_1)
 
-        objDB = Nothing
         Call gFrmプリント範囲.CntFP.cntsubFP_Disp(5)
         gFrmプリント範囲.CntFP.Refresh()
 

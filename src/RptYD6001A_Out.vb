@@ -279,14 +279,14 @@ Public Class RptYD6001A_Out
                 Else
                     ' Ratio of the totals, multiplied by 100 by the "%" format character. UDKEI
                     ' 150,000 over URKEI 200,000 gives 0.75, printed as "75.0%".
-                    txtGENKAR.Text = Format(CDec(decUDKEI) / CDec(decURKEI), "#,##0.0%")
+                    txtGENKAR.Text = Format(decUDKEI / decURKEI, "#,##0.0%")
                 End If
 
                 '% 粗利
                 If decURKEI < 1 Or decSORI < 1 Then
                     txtSORIR.Text = ""
                 Else
-                    txtSORIR.Text = Format(CDec(decSORI) / CDec(decURKEI), "#,##0.0%")
+                    txtSORIR.Text = Format(decSORI / decURKEI, "#,##0.0%")
                 End If
         End Select
     End Sub

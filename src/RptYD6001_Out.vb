@@ -307,8 +307,6 @@ Public Class RptYD6001_Out
     ''' </summary>
     Private Sub RptYD6001_FetchData(ByVal sender As Object, ByVal eArgs As DataDynamics.ActiveReports.ActiveReport.FetchEventArgs) Handles MyBase.FetchData
 
-        Dim intCNT As Integer = 0
-
         ' mintI is the index of the next row to hand over. Once it reaches the row count taken
         ' in New, the report ends. An empty table ends on the first fetch, so no detail row
         ' prints.

@@ -565,95 +565,89 @@ Public Class mFrmYD6001
     ''' throws InvalidCastException.
     ''' </summary>
     Private Sub subチェックボックス定義変換処理(ByVal strData() As String, ByVal intI As Integer)
-        Dim lngI As Integer
-        lngI = intI
-
-        gudtチェックボックス項目Data(lngI).mintFlag = strData(1)
-        gudtチェックボックス項目Data(lngI).mstrGbxNm = strData(2)
-        gudtチェックボックス項目Data(lngI).mintLocationX = strData(3)
-        gudtチェックボックス項目Data(lngI).mintLocationY = strData(4)
-        gudtチェックボックス項目Data(lngI).mintSizeWidth = strData(5)
-        gudtチェックボックス項目Data(lngI).mintSizeHeight = strData(6)
-        gudtチェックボックス項目Data(lngI).mblnchkNm1Flag = strData(7)
-        gudtチェックボックス項目Data(lngI).mintchkNm1_X = strData(8)
-        gudtチェックボックス項目Data(lngI).mintchkNm1_Y = strData(9)
-        gudtチェックボックス項目Data(lngI).mstrchkNm1 = (strData(10)).Trim()
-        gudtチェックボックス項目Data(lngI).mblnchkNm2Flag = strData(11)
-        gudtチェックボックス項目Data(lngI).mintchkNm2_X = strData(12)
-        gudtチェックボックス項目Data(lngI).mintchkNm2_Y = strData(13)
-        gudtチェックボックス項目Data(lngI).mstrchkNm2 = (strData(14)).Trim()
-        gudtチェックボックス項目Data(lngI).mblnchkNm3Flag = strData(15)
-        gudtチェックボックス項目Data(lngI).mintchkNm3_X = strData(16)
-        gudtチェックボックス項目Data(lngI).mintchkNm3_Y = strData(17)
-        gudtチェックボックス項目Data(lngI).mstrchkNm3 = (strData(18)).Trim()
-        gudtチェックボックス項目Data(lngI).mblnchkNm4Flag = strData(19)
-        gudtチェックボックス項目Data(lngI).mintchkNm4_X = strData(20)
-        gudtチェックボックス項目Data(lngI).mintchkNm4_Y = strData(21)
-        gudtチェックボックス項目Data(lngI).mstrchkNm4 = (strData(22)).Trim()
-        gudtチェックボックス項目Data(lngI).mblnchkNm5Flag = strData(23)
-        gudtチェックボックス項目Data(lngI).mintchkNm5_X = strData(24)
-        gudtチェックボックス項目Data(lngI).mintchkNm5_Y = strData(25)
-        gudtチェックボックス項目Data(lngI).mstrchkNm5 = (strData(26)).Trim()
-        gudtチェックボックス項目Data(lngI).mblnchkNm6Flag = strData(27)
-        gudtチェックボックス項目Data(lngI).mintchkNm6_X = strData(28)
-        gudtチェックボックス項目Data(lngI).mintchkNm6_Y = strData(29)
-        gudtチェックボックス項目Data(lngI).mstrchkNm6 = (strData(30)).Trim()
-        gudtチェックボックス項目Data(lngI).mblnchkNm7Flag = strData(31)
-        gudtチェックボックス項目Data(lngI).mintchkNm7_X = strData(32)
-        gudtチェックボックス項目Data(lngI).mintchkNm7_Y = strData(33)
-        gudtチェックボックス項目Data(lngI).mstrchkNm7 = (strData(34)).Trim()
-        gudtチェックボックス項目Data(lngI).mblnchkNm8Flag = strData(35)
-        gudtチェックボックス項目Data(lngI).mintchkNm8_X = strData(36)
-        gudtチェックボックス項目Data(lngI).mintchkNm8_Y = strData(37)
-        gudtチェックボックス項目Data(lngI).mstrchkNm8 = (strData(38)).Trim()
+        gudtチェックボックス項目Data(intI).mintFlag = strData(1)
+        gudtチェックボックス項目Data(intI).mstrGbxNm = strData(2)
+        gudtチェックボックス項目Data(intI).mintLocationX = strData(3)
+        gudtチェックボックス項目Data(intI).mintLocationY = strData(4)
+        gudtチェックボックス項目Data(intI).mintSizeWidth = strData(5)
+        gudtチェックボックス項目Data(intI).mintSizeHeight = strData(6)
+        gudtチェックボックス項目Data(intI).mblnchkNm1Flag = strData(7)
+        gudtチェックボックス項目Data(intI).mintchkNm1_X = strData(8)
+        gudtチェックボックス項目Data(intI).mintchkNm1_Y = strData(9)
+        gudtチェックボックス項目Data(intI).mstrchkNm1 = (strData(10)).Trim()
+        gudtチェックボックス項目Data(intI).mblnchkNm2Flag = strData(11)
+        gudtチェックボックス項目Data(intI).mintchkNm2_X = strData(12)
+        gudtチェックボックス項目Data(intI).mintchkNm2_Y = strData(13)
+        gudtチェックボックス項目Data(intI).mstrchkNm2 = (strData(14)).Trim()
+        gudtチェックボックス項目Data(intI).mblnchkNm3Flag = strData(15)
+        gudtチェックボックス項目Data(intI).mintchkNm3_X = strData(16)
+        gudtチェックボックス項目Data(intI).mintchkNm3_Y = strData(17)
+        gudtチェックボックス項目Data(intI).mstrchkNm3 = (strData(18)).Trim()
+        gudtチェックボックス項目Data(intI).mblnchkNm4Flag = strData(19)
+        gudtチェックボックス項目Data(intI).mintchkNm4_X = strData(20)
+        gudtチェックボックス項目Data(intI).mintchkNm4_Y = strData(21)
+        gudtチェックボックス項目Data(intI).mstrchkNm4 = (strData(22)).Trim()
+        gudtチェックボックス項目Data(intI).mblnchkNm5Flag = strData(23)
+        gudtチェックボックス項目Data(intI).mintchkNm5_X = strData(24)
+        gudtチェックボックス項目Data(intI).mintchkNm5_Y = strData(25)
+        gudtチェックボックス項目Data(intI).mstrchkNm5 = (strData(26)).Trim()
+        gudtチェックボックス項目Data(intI).mblnchkNm6Flag = strData(27)
+        gudtチェックボックス項目Data(intI).mintchkNm6_X = strData(28)
+        gudtチェックボックス項目Data(intI).mintchkNm6_Y = strData(29)
+        gudtチェックボックス項目Data(intI).mstrchkNm6 = (strData(30)).Trim()
+        gudtチェックボックス項目Data(intI).mblnchkNm7Flag = strData(31)
+        gudtチェックボックス項目Data(intI).mintchkNm7_X = strData(32)
+        gudtチェックボックス項目Data(intI).mintchkNm7_Y = strData(33)
+        gudtチェックボックス項目Data(intI).mstrchkNm7 = (strData(34)).Trim()
+        gudtチェックボックス項目Data(intI).mblnchkNm8Flag = strData(35)
+        gudtチェックボックス項目Data(intI).mintchkNm8_X = strData(36)
+        gudtチェックボックス項目Data(intI).mintchkNm8_Y = strData(37)
+        gudtチェックボックス項目Data(intI).mstrchkNm8 = (strData(38)).Trim()
     End Sub
     ''' <summary>
     ''' Same layout as the check box definitions: six group fields, then eight groups of flag, X, Y
     ''' and caption.
     ''' </summary>
     Private Sub subラジオボックス定義変換処理(ByVal strData() As String, ByVal intI As Integer)
-        Dim lngI As Integer
-        lngI = intI
+        gudtラジオボックス項目Data(intI).mintFlag = strData(1)
+        gudtラジオボックス項目Data(intI).mstrGbxNm = strData(2)
+        gudtラジオボックス項目Data(intI).mintLocationX = strData(3)
+        gudtラジオボックス項目Data(intI).mintLocationY = strData(4)
+        gudtラジオボックス項目Data(intI).mintSizeWidth = strData(5)
+        gudtラジオボックス項目Data(intI).mintSizeHeight = strData(6)
 
-        gudtラジオボックス項目Data(lngI).mintFlag = strData(1)
-        gudtラジオボックス項目Data(lngI).mstrGbxNm = strData(2)
-        gudtラジオボックス項目Data(lngI).mintLocationX = strData(3)
-        gudtラジオボックス項目Data(lngI).mintLocationY = strData(4)
-        gudtラジオボックス項目Data(lngI).mintSizeWidth = strData(5)
-        gudtラジオボックス項目Data(lngI).mintSizeHeight = strData(6)
-
-        gudtラジオボックス項目Data(lngI).mblnchkNm1Flag = strData(7)
-        gudtラジオボックス項目Data(lngI).mintchkNm1_X = strData(8)
-        gudtラジオボックス項目Data(lngI).mintchkNm1_Y = strData(9)
-        gudtラジオボックス項目Data(lngI).mstrchkNm1 = (strData(10)).Trim()
-        gudtラジオボックス項目Data(lngI).mblnchkNm2Flag = strData(11)
-        gudtラジオボックス項目Data(lngI).mintchkNm2_X = strData(12)
-        gudtラジオボックス項目Data(lngI).mintchkNm2_Y = strData(13)
-        gudtラジオボックス項目Data(lngI).mstrchkNm2 = (strData(14)).Trim()
-        gudtラジオボックス項目Data(lngI).mblnchkNm3Flag = strData(15)
-        gudtラジオボックス項目Data(lngI).mintchkNm3_X = strData(16)
-        gudtラジオボックス項目Data(lngI).mintchkNm3_Y = strData(17)
-        gudtラジオボックス項目Data(lngI).mstrchkNm3 = (strData(18)).Trim()
-        gudtラジオボックス項目Data(lngI).mblnchkNm4Flag = strData(19)
-        gudtラジオボックス項目Data(lngI).mintchkNm4_X = strData(20)
-        gudtラジオボックス項目Data(lngI).mintchkNm4_Y = strData(21)
-        gudtラジオボックス項目Data(lngI).mstrchkNm4 = (strData(22)).Trim()
-        gudtラジオボックス項目Data(lngI).mblnchkNm5Flag = strData(23)
-        gudtラジオボックス項目Data(lngI).mintchkNm5_X = strData(24)
-        gudtラジオボックス項目Data(lngI).mintchkNm5_Y = strData(25)
-        gudtラジオボックス項目Data(lngI).mstrchkNm5 = (strData(26)).Trim()
-        gudtラジオボックス項目Data(lngI).mblnchkNm6Flag = strData(27)
-        gudtラジオボックス項目Data(lngI).mintchkNm6_X = strData(28)
-        gudtラジオボックス項目Data(lngI).mintchkNm6_Y = strData(29)
-        gudtラジオボックス項目Data(lngI).mstrchkNm6 = (strData(30)).Trim()
-        gudtラジオボックス項目Data(lngI).mblnchkNm7Flag = strData(31)
-        gudtラジオボックス項目Data(lngI).mintchkNm7_X = strData(32)
-        gudtラジオボックス項目Data(lngI).mintchkNm7_Y = strData(33)
-        gudtラジオボックス項目Data(lngI).mstrchkNm7 = (strData(34)).Trim()
-        gudtラジオボックス項目Data(lngI).mblnchkNm8Flag = strData(35)
-        gudtラジオボックス項目Data(lngI).mintchkNm8_X = strData(36)
-        gudtラジオボックス項目Data(lngI).mintchkNm8_Y = strData(37)
-        gudtラジオボックス項目Data(lngI).mstrchkNm8 = (strData(38)).Trim()
+        gudtラジオボックス項目Data(intI).mblnchkNm1Flag = strData(7)
+        gudtラジオボックス項目Data(intI).mintchkNm1_X = strData(8)
+        gudtラジオボックス項目Data(intI).mintchkNm1_Y = strData(9)
+        gudtラジオボックス項目Data(intI).mstrchkNm1 = (strData(10)).Trim()
+        gudtラジオボックス項目Data(intI).mblnchkNm2Flag = strData(11)
+        gudtラジオボックス項目Data(intI).mintchkNm2_X = strData(12)
+        gudtラジオボックス項目Data(intI).mintchkNm2_Y = strData(13)
+        gudtラジオボックス項目Data(intI).mstrchkNm2 = (strData(14)).Trim()
+        gudtラジオボックス項目Data(intI).mblnchkNm3Flag = strData(15)
+        gudtラジオボックス項目Data(intI).mintchkNm3_X = strData(16)
+        gudtラジオボックス項目Data(intI).mintchkNm3_Y = strData(17)
+        gudtラジオボックス項目Data(intI).mstrchkNm3 = (strData(18)).Trim()
+        gudtラジオボックス項目Data(intI).mblnchkNm4Flag = strData(19)
+        gudtラジオボックス項目Data(intI).mintchkNm4_X = strData(20)
+        gudtラジオボックス項目Data(intI).mintchkNm4_Y = strData(21)
+        gudtラジオボックス項目Data(intI).mstrchkNm4 = (strData(22)).Trim()
+        gudtラジオボックス項目Data(intI).mblnchkNm5Flag = strData(23)
+        gudtラジオボックス項目Data(intI).mintchkNm5_X = strData(24)
+        gudtラジオボックス項目Data(intI).mintchkNm5_Y = strData(25)
+        gudtラジオボックス項目Data(intI).mstrchkNm5 = (strData(26)).Trim()
+        gudtラジオボックス項目Data(intI).mblnchkNm6Flag = strData(27)
+        gudtラジオボックス項目Data(intI).mintchkNm6_X = strData(28)
+        gudtラジオボックス項目Data(intI).mintchkNm6_Y = strData(29)
+        gudtラジオボックス項目Data(intI).mstrchkNm6 = (strData(30)).Trim()
+        gudtラジオボックス項目Data(intI).mblnchkNm7Flag = strData(31)
+        gudtラジオボックス項目Data(intI).mintchkNm7_X = strData(32)
+        gudtラジオボックス項目Data(intI).mintchkNm7_Y = strData(33)
+        gudtラジオボックス項目Data(intI).mstrchkNm7 = (strData(34)).Trim()
+        gudtラジオボックス項目Data(intI).mblnchkNm8Flag = strData(35)
+        gudtラジオボックス項目Data(intI).mintchkNm8_X = strData(36)
+        gudtラジオボックス項目Data(intI).mintchkNm8_Y = strData(37)
+        gudtラジオボックス項目Data(intI).mstrchkNm8 = (strData(38)).Trim()
     End Sub
 
     ''' <summary>
@@ -661,41 +655,38 @@ Public Class mFrmYD6001
     ''' converts implicitly to 1 or −100.
     ''' </summary>
     Private Sub sub各項目定義変換処理(ByVal strData() As String, ByVal intI As Integer)
-        Dim lngI As Integer
-        lngI = intI
-
-        gudt項目Data(lngI).mstrName = strData(1)
-        gudt項目Data(lngI).mintFlag = strData(2)
-        gudt項目Data(lngI).mintKey = strData(3)
-        gudt項目Data(lngI).mintPosX = strData(4)
-        gudt項目Data(lngI).mintPosY = strData(5)
-        gudt項目Data(lngI).mintIndex = strData(6)
-        gudt項目Data(lngI).mintTabStop = strData(7)
-        gudt項目Data(lngI).mintHome = strData(8)
-        gudt項目Data(lngI).mintOrder = strData(9)
-        gudt項目Data(lngI).mintNoteFlag = strData(10)
-        gudt項目Data(lngI).mstrNoteContents = strData(11)
+        gudt項目Data(intI).mstrName = strData(1)
+        gudt項目Data(intI).mintFlag = strData(2)
+        gudt項目Data(intI).mintKey = strData(3)
+        gudt項目Data(intI).mintPosX = strData(4)
+        gudt項目Data(intI).mintPosY = strData(5)
+        gudt項目Data(intI).mintIndex = strData(6)
+        gudt項目Data(intI).mintTabStop = strData(7)
+        gudt項目Data(intI).mintHome = strData(8)
+        gudt項目Data(intI).mintOrder = strData(9)
+        gudt項目Data(intI).mintNoteFlag = strData(10)
+        gudt項目Data(intI).mstrNoteContents = strData(11)
         ' The To flag is read only for active items (Flag 1). Inactive items therefore never show
         ' a To box.
-        If gudt項目Data(lngI).mintFlag = 1 Then
-            gudt項目Data(lngI).mintToTxtFlag = strData(12)
+        If gudt項目Data(intI).mintFlag = 1 Then
+            gudt項目Data(intI).mintToTxtFlag = strData(12)
         Else
-            gudt項目Data(lngI).mintToTxtFlag = 0
+            gudt項目Data(intI).mintToTxtFlag = 0
         End If
         'INDEX==16の時は、textBox型が異なる  Stringでセットする INDEX==省略
         If intI = 16 Then
             ' Item 16 keeps its bounds as strings, because its default upper bound is letters that
             ' a numeric conversion would reject.
-            gudt項目Data(lngI).mstrInitFrom = strData(13)
-            gudt項目Data(lngI).mstrInitTo = (strData(14)).Trim()
+            gudt項目Data(intI).mstrInitFrom = strData(13)
+            gudt項目Data(intI).mstrInitTo = (strData(14)).Trim()
         Else
-            gudt項目Data(lngI).mlngInitFrom = strData(13)
-            gudt項目Data(lngI).mlngInitTo = strData(14)
+            gudt項目Data(intI).mlngInitFrom = strData(13)
+            gudt項目Data(intI).mlngInitTo = strData(14)
         End If
-        gudt項目Data(lngI).mintNnsMaxByte = strData(15)
-        gudt項目Data(lngI).mintCopyFlag = strData(16)
-        gudt項目Data(lngI).mstrMemo1 = strData(17)
-        gudt項目Data(lngI).mstrMemo2 = strData(18)
+        gudt項目Data(intI).mintNnsMaxByte = strData(15)
+        gudt項目Data(intI).mintCopyFlag = strData(16)
+        gudt項目Data(intI).mstrMemo1 = strData(17)
+        gudt項目Data(intI).mstrMemo2 = strData(18)
     End Sub
     ''' <summary>
     ''' Only the first five fields are kept, in gudtCommandData(1) to (5). Any further fields are
@@ -725,41 +716,36 @@ Public Class mFrmYD6001
     ''' Reads header fields 1 to 30, so each header line needs at least 31 fields.
     ''' </summary>
     Private Sub sub帳票ヘッダー項目定義変換処理(ByVal strData() As String, ByVal intI As Integer)
-
-
-        Dim lngI As Integer
-        lngI = intI
-
-        gudt帳票ヘッダー項目Data(lngI).mstrHeaderNm1 = strData(1)
-        gudt帳票ヘッダー項目Data(lngI).mstrHeaderNm2 = strData(2)
-        gudt帳票ヘッダー項目Data(lngI).mstrHeaderNm3 = strData(3)
-        gudt帳票ヘッダー項目Data(lngI).mstrHeaderNm4 = strData(4)
-        gudt帳票ヘッダー項目Data(lngI).mstrHeaderNm5 = strData(5)
-        gudt帳票ヘッダー項目Data(lngI).mstrHeaderNm6 = strData(6)
-        gudt帳票ヘッダー項目Data(lngI).mstrHeaderNm7 = strData(7)
-        gudt帳票ヘッダー項目Data(lngI).mstrHeaderNm8 = strData(8)
-        gudt帳票ヘッダー項目Data(lngI).mstrHeaderNm9 = strData(9)
-        gudt帳票ヘッダー項目Data(lngI).mstrHeaderNm10 = strData(10)
-        gudt帳票ヘッダー項目Data(lngI).mstrHeaderNm11 = strData(11)
-        gudt帳票ヘッダー項目Data(lngI).mstrHeaderNm12 = strData(12)
-        gudt帳票ヘッダー項目Data(lngI).mstrHeaderNm13 = strData(13)
-        gudt帳票ヘッダー項目Data(lngI).mstrHeaderNm14 = strData(14)
-        gudt帳票ヘッダー項目Data(lngI).mstrHeaderNm15 = strData(15)
-        gudt帳票ヘッダー項目Data(lngI).mstrHeaderNm16 = strData(16)
-        gudt帳票ヘッダー項目Data(lngI).mstrHeaderNm17 = strData(17)
-        gudt帳票ヘッダー項目Data(lngI).mstrHeaderNm18 = strData(18)
-        gudt帳票ヘッダー項目Data(lngI).mstrHeaderNm19 = strData(19)
-        gudt帳票ヘッダー項目Data(lngI).mstrHeaderNm20 = strData(20)
-        gudt帳票ヘッダー項目Data(lngI).mstrHeaderNm21 = strData(21)
-        gudt帳票ヘッダー項目Data(lngI).mstrHeaderNm22 = strData(22)
-        gudt帳票ヘッダー項目Data(lngI).mstrHeaderNm23 = strData(23)
-        gudt帳票ヘッダー項目Data(lngI).mstrHeaderNm24 = strData(24)
-        gudt帳票ヘッダー項目Data(lngI).mstrHeaderNm25 = strData(25)
-        gudt帳票ヘッダー項目Data(lngI).mstrHeaderNm26 = strData(26)
-        gudt帳票ヘッダー項目Data(lngI).mstrHeaderNm27 = strData(27)
-        gudt帳票ヘッダー項目Data(lngI).mstrHeaderNm28 = strData(28)
-        gudt帳票ヘッダー項目Data(lngI).mstrHeaderNm29 = strData(29)
-        gudt帳票ヘッダー項目Data(lngI).mstrHeaderNm30 = strData(30)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm1 = strData(1)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm2 = strData(2)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm3 = strData(3)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm4 = strData(4)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm5 = strData(5)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm6 = strData(6)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm7 = strData(7)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm8 = strData(8)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm9 = strData(9)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm10 = strData(10)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm11 = strData(11)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm12 = strData(12)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm13 = strData(13)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm14 = strData(14)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm15 = strData(15)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm16 = strData(16)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm17 = strData(17)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm18 = strData(18)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm19 = strData(19)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm20 = strData(20)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm21 = strData(21)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm22 = strData(22)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm23 = strData(23)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm24 = strData(24)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm25 = strData(25)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm26 = strData(26)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm27 = strData(27)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm28 = strData(28)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm29 = strData(29)
+        gudt帳票ヘッダー項目Data(intI).mstrHeaderNm30 = strData(30)
 
     End Sub
 
@@ -1282,7 +1268,6 @@ Public Class mFrmYD6001
     ''' gintIniCSV_WRITE_Last is 1.
     ''' </summary>
     Private Sub subＣＳＶ書出処理()
-        Dim strFIleNm As String
         Dim intPrint As Integer
         With gobjCommDB
             If .FncGET_MSG(26, 26) Then
@@ -1303,7 +1288,6 @@ Public Class mFrmYD6001
         gobjCommDB.mstrCSV_Write_Filter_Chk = ".CSV"
 
         gobjCommDB.pfcCSV_Write_Main()
-        strFIleNm = gobjCommDB.mstrCSV_Write_File_Name
         intPrint = gobjCommDB.mintCSV_Write_Status
         If intPrint = 0 Then
             With gobjCommDB
@@ -1655,7 +1639,6 @@ Public Class mFrmYD6001
                 '   CSV出力
                 If FncCSV_Write(strData) = False Then
                     Return False
-                    Exit Function
                 End If
             Next
         End With
@@ -2208,9 +2191,6 @@ Public Class mFrmYD6001
     ''' </summary>
     Private Sub sub集計明細_共通項目作成()
 
-        Dim intCOUNT As Integer
-        Dim intR As Integer
-
         '  *******************************
         '   集計明細キー作成
         '  *******************************
@@ -2468,7 +2448,6 @@ Public Class mFrmYD6001
     '   PDFファイル書出し処理    2011/01
     '-------------------------------------
     Private Function subPDFFile_Out() As Integer
-        Dim strFIleNm As String
         Dim intPrint As Integer
 
         gobjCommDB.mstrCSV_Write_Title = Replace(Replace(gHeaderTitle, "　", ""), " ", "") + "ＰＤＦ書出し"
@@ -2479,7 +2458,6 @@ Public Class mFrmYD6001
         gobjCommDB.mstrCSV_Write_Filter_Chk = ".PDF"
 
         gobjCommDB.pfcCSV_Write_Main()
-        strFIleNm = gobjCommDB.mstrCSV_Write_File_Name
         intPrint = gobjCommDB.mintCSV_Write_Status
         If intPrint = 0 Then
             With gobjCommDB
