@@ -225,16 +225,13 @@ Public Class RptYD6001A_Out
 #Region "フォーマット処理"
 
     Private Sub Detail_Format(ByVal sender As Object, ByVal e As System.EventArgs) Handles Detail.Format
-        Dim j As Integer
-
-        j = 2
         ' Captions come from entry 2 of gudt帳票ヘッダー項目Data, the same entry that sets the group
         ' header captions, so the bookmark labels match the printed headings. One bookmark is
         ' added for every detail row.
-        Me.Detail.AddBookmark("(" & gudt帳票ヘッダー項目Data(j).mstrHeaderNm1 & "：" & lblTenpoCD.Text & ")" & lblTENPONM.Text _
-                            & "(" & gudt帳票ヘッダー項目Data(j).mstrHeaderNm3 & "：" & lblBUSYOCD.Text & ")" & lblBUSYONM.Text _
-                            & "(" & gudt帳票ヘッダー項目Data(j).mstrHeaderNm11 & "：" & lblSIIRECD.Text & ")" _
-                            & "(" & gudt帳票ヘッダー項目Data(j).mstrHeaderNm12 & "：" & lblJAN.Text & ")" & lblName.Text)
+        Me.Detail.AddBookmark("(" & gudt帳票ヘッダー項目Data(C_ヘッダー2).mstrHeaderNm1 & "：" & lblTenpoCD.Text & ")" & lblTENPONM.Text _
+                            & "(" & gudt帳票ヘッダー項目Data(C_ヘッダー2).mstrHeaderNm3 & "：" & lblBUSYOCD.Text & ")" & lblBUSYONM.Text _
+                            & "(" & gudt帳票ヘッダー項目Data(C_ヘッダー2).mstrHeaderNm11 & "：" & lblSIIRECD.Text & ")" _
+                            & "(" & gudt帳票ヘッダー項目Data(C_ヘッダー2).mstrHeaderNm12 & "：" & lblJAN.Text & ")" & lblName.Text)
 
         '奇数行の色を変える
         If i Mod 2 = 0 Then
@@ -586,7 +583,7 @@ Public Class RptYD6001A_Out
         Dim i As Integer
 
         '集計表－切取り
-        i = 2
+        i = C_ラジオ2
         ' Each option label is filled only when that radio group's flag is 1. A type outside 1 to
         ' 8 leaves the label visible with its layout text.
         If gudtラジオボックス項目Data(i).mintFlag = 1 Then
@@ -621,7 +618,7 @@ Public Class RptYD6001A_Out
         End If
 
         '種類
-        i = 1
+        i = C_ラジオ1
         ' gintRbn1_Type is the same value that picks cost (6) or retail (7) figures in FetchData
         ' and in the footer.
         If gudtラジオボックス項目Data(i).mintFlag = 1 Then
@@ -656,7 +653,7 @@ Public Class RptYD6001A_Out
         End If
 
         '種類
-        i = 3
+        i = C_ラジオ3
         If gudtラジオボックス項目Data(i).mintFlag = 1 Then
             Me.lbl13.Visible = True
             Select Case gintRbn3_Type
@@ -692,7 +689,7 @@ Public Class RptYD6001A_Out
         Dim j As Integer
 
         '店舗
-        j = 2
+        j = C_ヘッダー2
         ' Entry 2 holds the captions for the store, department and product columns. Entry 1 below
         ' holds the amount captions.
         Me.lblTENPO.Text = gudt帳票ヘッダー項目Data(j).mstrHeaderNm1
@@ -704,7 +701,7 @@ Public Class RptYD6001A_Out
         Me.lblH02.Text = gudt帳票ヘッダー項目Data(j).mstrHeaderNm12
         Me.lblH03.Text = gudt帳票ヘッダー項目Data(j).mstrHeaderNm13
 
-        j = 1
+        j = C_ヘッダー1
         Me.lblH04.Text = gudt帳票ヘッダー項目Data(j).mstrHeaderNm14
         Me.lblH05.Text = gudt帳票ヘッダー項目Data(j).mstrHeaderNm15
         Me.lblH06.Text = gudt帳票ヘッダー項目Data(j).mstrHeaderNm2

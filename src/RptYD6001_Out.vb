@@ -406,38 +406,34 @@ Public Class RptYD6001_Out
     ''' Adds a bookmark for each detail row and alternates its shading.
     ''' </summary>
     Private Sub Detail_Format(ByVal sender As Object, ByVal e As System.EventArgs) Handles Detail.Format
-        Dim mintITEM As Integer
-
         ' Always reads entry 2 of the header name data, the same entry used for the store and
         ' department captions.
-        mintITEM = 2
-
         Select Case gintRbn1_Type
             Case 1
                 ' The bookmark is built from the label texts, which hold the current row's
                 ' bound values when Format runs. Type 1 uses header name 1 with the item code
                 ' and name.
-                Me.Detail.AddBookmark("(" & ModYD6001_Main.gudt帳票ヘッダー項目Data(mintITEM).mstrHeaderNm1 & "：" & Me.lblITEM.Text & ")" & Me.lblName.Text)
+                Me.Detail.AddBookmark("(" & ModYD6001_Main.gudt帳票ヘッダー項目Data(C_ヘッダー2).mstrHeaderNm1 & "：" & Me.lblITEM.Text & ")" & Me.lblName.Text)
 
             Case 2
-                Me.Detail.AddBookmark("(" & ModYD6001_Main.gudt帳票ヘッダー項目Data(mintITEM).mstrHeaderNm3 & "：" & Me.lblITEM.Text & ")" & Me.lblName.Text)
+                Me.Detail.AddBookmark("(" & ModYD6001_Main.gudt帳票ヘッダー項目Data(C_ヘッダー2).mstrHeaderNm3 & "：" & Me.lblITEM.Text & ")" & Me.lblName.Text)
 
             ' Types 3 to 5 nest store, department and item in one bookmark. Only the item's
             ' header name changes: name 5, 7 or 9 for types 3, 4 and 5.
             Case 3
-                Me.Detail.AddBookmark("(" & ModYD6001_Main.gudt帳票ヘッダー項目Data(mintITEM).mstrHeaderNm1 & "：" & Me.lblTenpoCD.Text & ")" & Me.lblTENPONM.Text & _
-                                      "(" & ModYD6001_Main.gudt帳票ヘッダー項目Data(mintITEM).mstrHeaderNm3 & "：" & Me.lblBUSYOCD.Text & ")" & Me.lblBUSYONM.Text & _
-                                      "(" & ModYD6001_Main.gudt帳票ヘッダー項目Data(mintITEM).mstrHeaderNm5 & "：" & Me.lblITEM.Text & ")" & Me.lblName.Text)
+                Me.Detail.AddBookmark("(" & ModYD6001_Main.gudt帳票ヘッダー項目Data(C_ヘッダー2).mstrHeaderNm1 & "：" & Me.lblTenpoCD.Text & ")" & Me.lblTENPONM.Text & _
+                                      "(" & ModYD6001_Main.gudt帳票ヘッダー項目Data(C_ヘッダー2).mstrHeaderNm3 & "：" & Me.lblBUSYOCD.Text & ")" & Me.lblBUSYONM.Text & _
+                                      "(" & ModYD6001_Main.gudt帳票ヘッダー項目Data(C_ヘッダー2).mstrHeaderNm5 & "：" & Me.lblITEM.Text & ")" & Me.lblName.Text)
 
             Case 4
-                Me.Detail.AddBookmark("(" & ModYD6001_Main.gudt帳票ヘッダー項目Data(mintITEM).mstrHeaderNm1 & "：" & Me.lblTenpoCD.Text & ")" & Me.lblTENPONM.Text & _
-                                      "(" & ModYD6001_Main.gudt帳票ヘッダー項目Data(mintITEM).mstrHeaderNm3 & "：" & Me.lblBUSYOCD.Text & ")" & Me.lblBUSYONM.Text & _
-                                      "(" & ModYD6001_Main.gudt帳票ヘッダー項目Data(mintITEM).mstrHeaderNm7 & "：" & Me.lblITEM.Text & ")" & Me.lblName.Text)
+                Me.Detail.AddBookmark("(" & ModYD6001_Main.gudt帳票ヘッダー項目Data(C_ヘッダー2).mstrHeaderNm1 & "：" & Me.lblTenpoCD.Text & ")" & Me.lblTENPONM.Text & _
+                                      "(" & ModYD6001_Main.gudt帳票ヘッダー項目Data(C_ヘッダー2).mstrHeaderNm3 & "：" & Me.lblBUSYOCD.Text & ")" & Me.lblBUSYONM.Text & _
+                                      "(" & ModYD6001_Main.gudt帳票ヘッダー項目Data(C_ヘッダー2).mstrHeaderNm7 & "：" & Me.lblITEM.Text & ")" & Me.lblName.Text)
 
             Case 5
-                Me.Detail.AddBookmark("(" & ModYD6001_Main.gudt帳票ヘッダー項目Data(mintITEM).mstrHeaderNm1 & "：" & Me.lblTenpoCD.Text & ")" & Me.lblTENPONM.Text & _
-                                      "(" & ModYD6001_Main.gudt帳票ヘッダー項目Data(mintITEM).mstrHeaderNm3 & "：" & Me.lblBUSYOCD.Text & ")" & Me.lblBUSYONM.Text & _
-                                      "(" & ModYD6001_Main.gudt帳票ヘッダー項目Data(mintITEM).mstrHeaderNm9 & "：" & Me.lblITEM.Text & ")" & Me.lblName.Text)
+                Me.Detail.AddBookmark("(" & ModYD6001_Main.gudt帳票ヘッダー項目Data(C_ヘッダー2).mstrHeaderNm1 & "：" & Me.lblTenpoCD.Text & ")" & Me.lblTENPONM.Text & _
+                                      "(" & ModYD6001_Main.gudt帳票ヘッダー項目Data(C_ヘッダー2).mstrHeaderNm3 & "：" & Me.lblBUSYOCD.Text & ")" & Me.lblBUSYONM.Text & _
+                                      "(" & ModYD6001_Main.gudt帳票ヘッダー項目Data(C_ヘッダー2).mstrHeaderNm9 & "：" & Me.lblITEM.Text & ")" & Me.lblName.Text)
 
         End Select
 
@@ -696,114 +692,114 @@ Public Class RptYD6001_Out
 
         ' The radio-group caption shows only when that group's flag is 1. A type outside 1 to
         ' 8 makes the label visible but leaves the text from the layout.
-        Select Case gudtラジオボックス項目Data(2).mintFlag
+        Select Case gudtラジオボックス項目Data(C_ラジオ2).mintFlag
             Case = 1
                 Me.lbl11.Visible = True
                 Select Case gintRbn2_Type
                     Case 1
-                        lbl11.Text = gudtラジオボックス項目Data(2).mstrGbxNm & Space(2) & gudtラジオボックス項目Data(2).mstrchkNm1
+                        lbl11.Text = gudtラジオボックス項目Data(C_ラジオ2).mstrGbxNm & Space(2) & gudtラジオボックス項目Data(C_ラジオ2).mstrchkNm1
                     Case 2
-                        lbl11.Text = gudtラジオボックス項目Data(2).mstrGbxNm & Space(2) & gudtラジオボックス項目Data(2).mstrchkNm2
+                        lbl11.Text = gudtラジオボックス項目Data(C_ラジオ2).mstrGbxNm & Space(2) & gudtラジオボックス項目Data(C_ラジオ2).mstrchkNm2
                     Case 3
-                        lbl11.Text = gudtラジオボックス項目Data(2).mstrGbxNm & Space(2) & gudtラジオボックス項目Data(2).mstrchkNm3
+                        lbl11.Text = gudtラジオボックス項目Data(C_ラジオ2).mstrGbxNm & Space(2) & gudtラジオボックス項目Data(C_ラジオ2).mstrchkNm3
                     Case 4
-                        lbl11.Text = gudtラジオボックス項目Data(2).mstrGbxNm & Space(2) & gudtラジオボックス項目Data(2).mstrchkNm4
+                        lbl11.Text = gudtラジオボックス項目Data(C_ラジオ2).mstrGbxNm & Space(2) & gudtラジオボックス項目Data(C_ラジオ2).mstrchkNm4
                     Case 5
-                        lbl11.Text = gudtラジオボックス項目Data(2).mstrGbxNm & Space(2) & gudtラジオボックス項目Data(2).mstrchkNm5
+                        lbl11.Text = gudtラジオボックス項目Data(C_ラジオ2).mstrGbxNm & Space(2) & gudtラジオボックス項目Data(C_ラジオ2).mstrchkNm5
                     Case 6
-                        lbl11.Text = gudtラジオボックス項目Data(2).mstrGbxNm & Space(2) & gudtラジオボックス項目Data(2).mstrchkNm6
+                        lbl11.Text = gudtラジオボックス項目Data(C_ラジオ2).mstrGbxNm & Space(2) & gudtラジオボックス項目Data(C_ラジオ2).mstrchkNm6
                     Case 7
-                        lbl11.Text = gudtラジオボックス項目Data(2).mstrGbxNm & Space(2) & gudtラジオボックス項目Data(2).mstrchkNm7
+                        lbl11.Text = gudtラジオボックス項目Data(C_ラジオ2).mstrGbxNm & Space(2) & gudtラジオボックス項目Data(C_ラジオ2).mstrchkNm7
                     Case 8
-                        lbl11.Text = gudtラジオボックス項目Data(2).mstrGbxNm & Space(2) & gudtラジオボックス項目Data(2).mstrchkNm8
+                        lbl11.Text = gudtラジオボックス項目Data(C_ラジオ2).mstrGbxNm & Space(2) & gudtラジオボックス項目Data(C_ラジオ2).mstrchkNm8
                 End Select
         End Select
 
-        Select Case gudtラジオボックス項目Data(1).mintFlag
+        Select Case gudtラジオボックス項目Data(C_ラジオ1).mintFlag
             Case = 1
                 Me.lbl12.Visible = True
                 Select Case gintRbn1_Type
                     Case 1
-                        lbl12.Text = gudtラジオボックス項目Data(1).mstrGbxNm & Space(2) & gudtラジオボックス項目Data(1).mstrchkNm1
+                        lbl12.Text = gudtラジオボックス項目Data(C_ラジオ1).mstrGbxNm & Space(2) & gudtラジオボックス項目Data(C_ラジオ1).mstrchkNm1
                     Case 2
-                        lbl12.Text = gudtラジオボックス項目Data(1).mstrGbxNm & Space(2) & gudtラジオボックス項目Data(1).mstrchkNm2
+                        lbl12.Text = gudtラジオボックス項目Data(C_ラジオ1).mstrGbxNm & Space(2) & gudtラジオボックス項目Data(C_ラジオ1).mstrchkNm2
                     Case 3
-                        lbl12.Text = gudtラジオボックス項目Data(1).mstrGbxNm & Space(2) & gudtラジオボックス項目Data(1).mstrchkNm3
+                        lbl12.Text = gudtラジオボックス項目Data(C_ラジオ1).mstrGbxNm & Space(2) & gudtラジオボックス項目Data(C_ラジオ1).mstrchkNm3
                     Case 4
-                        lbl12.Text = gudtラジオボックス項目Data(1).mstrGbxNm & Space(2) & gudtラジオボックス項目Data(1).mstrchkNm4
+                        lbl12.Text = gudtラジオボックス項目Data(C_ラジオ1).mstrGbxNm & Space(2) & gudtラジオボックス項目Data(C_ラジオ1).mstrchkNm4
                     Case 5
-                        lbl12.Text = gudtラジオボックス項目Data(1).mstrGbxNm & Space(2) & gudtラジオボックス項目Data(1).mstrchkNm5
+                        lbl12.Text = gudtラジオボックス項目Data(C_ラジオ1).mstrGbxNm & Space(2) & gudtラジオボックス項目Data(C_ラジオ1).mstrchkNm5
                     Case 6
-                        lbl12.Text = gudtラジオボックス項目Data(1).mstrGbxNm & Space(2) & gudtラジオボックス項目Data(1).mstrchkNm6
+                        lbl12.Text = gudtラジオボックス項目Data(C_ラジオ1).mstrGbxNm & Space(2) & gudtラジオボックス項目Data(C_ラジオ1).mstrchkNm6
                     Case 7
-                        lbl12.Text = gudtラジオボックス項目Data(1).mstrGbxNm & Space(2) & gudtラジオボックス項目Data(1).mstrchkNm7
+                        lbl12.Text = gudtラジオボックス項目Data(C_ラジオ1).mstrGbxNm & Space(2) & gudtラジオボックス項目Data(C_ラジオ1).mstrchkNm7
                     Case 8
-                        lbl12.Text = gudtラジオボックス項目Data(1).mstrGbxNm & Space(2) & gudtラジオボックス項目Data(1).mstrchkNm8
+                        lbl12.Text = gudtラジオボックス項目Data(C_ラジオ1).mstrGbxNm & Space(2) & gudtラジオボックス項目Data(C_ラジオ1).mstrchkNm8
                 End Select
         End Select
 
-        Select Case gudtラジオボックス項目Data(3).mintFlag
+        Select Case gudtラジオボックス項目Data(C_ラジオ3).mintFlag
             Case = 1
                 Me.lbl13.Visible = True
 
                 Select Case gintRbn3_Type
                     Case 1
-                        lbl13.Text = gudtラジオボックス項目Data(3).mstrGbxNm & Space(2) & gudtラジオボックス項目Data(3).mstrchkNm1
+                        lbl13.Text = gudtラジオボックス項目Data(C_ラジオ3).mstrGbxNm & Space(2) & gudtラジオボックス項目Data(C_ラジオ3).mstrchkNm1
                     Case 2
-                        lbl13.Text = gudtラジオボックス項目Data(3).mstrGbxNm & Space(2) & gudtラジオボックス項目Data(3).mstrchkNm2
+                        lbl13.Text = gudtラジオボックス項目Data(C_ラジオ3).mstrGbxNm & Space(2) & gudtラジオボックス項目Data(C_ラジオ3).mstrchkNm2
                     Case 3
-                        lbl13.Text = gudtラジオボックス項目Data(3).mstrGbxNm & Space(2) & gudtラジオボックス項目Data(3).mstrchkNm3
+                        lbl13.Text = gudtラジオボックス項目Data(C_ラジオ3).mstrGbxNm & Space(2) & gudtラジオボックス項目Data(C_ラジオ3).mstrchkNm3
                     Case 4
-                        lbl13.Text = gudtラジオボックス項目Data(3).mstrGbxNm & Space(2) & gudtラジオボックス項目Data(3).mstrchkNm4
+                        lbl13.Text = gudtラジオボックス項目Data(C_ラジオ3).mstrGbxNm & Space(2) & gudtラジオボックス項目Data(C_ラジオ3).mstrchkNm4
                     Case 5
-                        lbl13.Text = gudtラジオボックス項目Data(3).mstrGbxNm & Space(2) & gudtラジオボックス項目Data(3).mstrchkNm5
+                        lbl13.Text = gudtラジオボックス項目Data(C_ラジオ3).mstrGbxNm & Space(2) & gudtラジオボックス項目Data(C_ラジオ3).mstrchkNm5
                     Case 6
-                        lbl13.Text = gudtラジオボックス項目Data(3).mstrGbxNm & Space(2) & gudtラジオボックス項目Data(3).mstrchkNm6
+                        lbl13.Text = gudtラジオボックス項目Data(C_ラジオ3).mstrGbxNm & Space(2) & gudtラジオボックス項目Data(C_ラジオ3).mstrchkNm6
                     Case 7
-                        lbl13.Text = gudtラジオボックス項目Data(3).mstrGbxNm & Space(2) & gudtラジオボックス項目Data(3).mstrchkNm7
+                        lbl13.Text = gudtラジオボックス項目Data(C_ラジオ3).mstrGbxNm & Space(2) & gudtラジオボックス項目Data(C_ラジオ3).mstrchkNm7
                     Case 8
-                        lbl13.Text = gudtラジオボックス項目Data(3).mstrGbxNm & Space(2) & gudtラジオボックス項目Data(3).mstrchkNm8
+                        lbl13.Text = gudtラジオボックス項目Data(C_ラジオ3).mstrGbxNm & Space(2) & gudtラジオボックス項目Data(C_ラジオ3).mstrchkNm8
                 End Select
         End Select
 
         'ヘッダーNo設定
 
         ' 帳票ヘッダー情報名称-------------------------------
-        Me.lblTENPO.Text = gudt帳票ヘッダー項目Data(2).mstrHeaderNm1
-        Me.lblBUSYO.Text = gudt帳票ヘッダー項目Data(2).mstrHeaderNm3
+        Me.lblTENPO.Text = gudt帳票ヘッダー項目Data(C_ヘッダー2).mstrHeaderNm1
+        Me.lblBUSYO.Text = gudt帳票ヘッダー項目Data(C_ヘッダー2).mstrHeaderNm3
 
         ' The first column caption depends on the breakdown type: header names 2, 4, 6, 8 and
         ' 10 for types 1 to 5. Any other type keeps the text from the layout.
         Select Case gintRbn1_Type
             Case 1
-                Me.lblH01.Text = gudt帳票ヘッダー項目Data(2).mstrHeaderNm2
+                Me.lblH01.Text = gudt帳票ヘッダー項目Data(C_ヘッダー2).mstrHeaderNm2
 
                 '2002.11.25 Add Start
             Case 2
-                Me.lblH01.Text = gudt帳票ヘッダー項目Data(2).mstrHeaderNm4
+                Me.lblH01.Text = gudt帳票ヘッダー項目Data(C_ヘッダー2).mstrHeaderNm4
                 '2002.11.25 Add End
 
             Case 3
-                Me.lblH01.Text = gudt帳票ヘッダー項目Data(2).mstrHeaderNm6
+                Me.lblH01.Text = gudt帳票ヘッダー項目Data(C_ヘッダー2).mstrHeaderNm6
 
             Case 4
-                Me.lblH01.Text = gudt帳票ヘッダー項目Data(2).mstrHeaderNm8
+                Me.lblH01.Text = gudt帳票ヘッダー項目Data(C_ヘッダー2).mstrHeaderNm8
             Case 5
-                Me.lblH01.Text = gudt帳票ヘッダー項目Data(2).mstrHeaderNm10
+                Me.lblH01.Text = gudt帳票ヘッダー項目Data(C_ヘッダー2).mstrHeaderNm10
         End Select
         ' The remaining column captions always come from entry 1, names 2 to 13.
-        Me.lblH02.Text = gudt帳票ヘッダー項目Data(1).mstrHeaderNm2
-        Me.lblH03.Text = gudt帳票ヘッダー項目Data(1).mstrHeaderNm3
-        Me.lblH04.Text = gudt帳票ヘッダー項目Data(1).mstrHeaderNm4
-        Me.lblH05.Text = gudt帳票ヘッダー項目Data(1).mstrHeaderNm5
-        Me.lblH06.Text = gudt帳票ヘッダー項目Data(1).mstrHeaderNm6
-        Me.lblH07.Text = gudt帳票ヘッダー項目Data(1).mstrHeaderNm7
-        Me.lblH08.Text = gudt帳票ヘッダー項目Data(1).mstrHeaderNm8
-        Me.lblH09.Text = gudt帳票ヘッダー項目Data(1).mstrHeaderNm9
-        Me.lblH10.Text = gudt帳票ヘッダー項目Data(1).mstrHeaderNm10
-        Me.lblH11.Text = gudt帳票ヘッダー項目Data(1).mstrHeaderNm11
-        Me.lblH12.Text = gudt帳票ヘッダー項目Data(1).mstrHeaderNm12
-        Me.lblH13.Text = gudt帳票ヘッダー項目Data(1).mstrHeaderNm13
+        Me.lblH02.Text = gudt帳票ヘッダー項目Data(C_ヘッダー1).mstrHeaderNm2
+        Me.lblH03.Text = gudt帳票ヘッダー項目Data(C_ヘッダー1).mstrHeaderNm3
+        Me.lblH04.Text = gudt帳票ヘッダー項目Data(C_ヘッダー1).mstrHeaderNm4
+        Me.lblH05.Text = gudt帳票ヘッダー項目Data(C_ヘッダー1).mstrHeaderNm5
+        Me.lblH06.Text = gudt帳票ヘッダー項目Data(C_ヘッダー1).mstrHeaderNm6
+        Me.lblH07.Text = gudt帳票ヘッダー項目Data(C_ヘッダー1).mstrHeaderNm7
+        Me.lblH08.Text = gudt帳票ヘッダー項目Data(C_ヘッダー1).mstrHeaderNm8
+        Me.lblH09.Text = gudt帳票ヘッダー項目Data(C_ヘッダー1).mstrHeaderNm9
+        Me.lblH10.Text = gudt帳票ヘッダー項目Data(C_ヘッダー1).mstrHeaderNm10
+        Me.lblH11.Text = gudt帳票ヘッダー項目Data(C_ヘッダー1).mstrHeaderNm11
+        Me.lblH12.Text = gudt帳票ヘッダー項目Data(C_ヘッダー1).mstrHeaderNm12
+        Me.lblH13.Text = gudt帳票ヘッダー項目Data(C_ヘッダー1).mstrHeaderNm13
 
         'ここまで -------------------------------------------
 

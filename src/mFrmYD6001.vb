@@ -337,15 +337,15 @@ Public Class mFrmYD6001
             .CntHP.mcntHP_Disp()
             ' This sets the final key state: F1, F3, F5 to F8, F13 and F17 on, F12 off. It
             ' overrides the flags copied in the loop above.
-            .Fkey(1) = True
-            .Fkey(3) = True
-            .Fkey(5) = True
-            .Fkey(6) = True
-            .Fkey(7) = True
-            .Fkey(8) = True
-            .Fkey(12) = False
-            .Fkey(13) = True
-            .Fkey(17) = True
+            .Fkey(C_F終了) = True
+            .Fkey(C_F中止) = True
+            .Fkey(C_F印刷) = True
+            .Fkey(C_F即印刷) = True
+            .Fkey(C_FＰＤＦ) = True
+            .Fkey(C_FＣＳＶ) = True
+            .Fkey(C_F実行) = False
+            .Fkey(C_F担当) = True
+            .Fkey(C_F設定) = True
 
             .subFkey_Function()
 
@@ -354,13 +354,13 @@ Public Class mFrmYD6001
             Call subCommand_処理()
 
             'ラジオボックスデフォルト設定
-            .gudtチェックボックス項目Data(1).mblnchkNm1_Chk = True
+            .gudtチェックボックス項目Data(C_チェック1).mblnchkNm1_Chk = True
             ' Defaults: the first three boxes of check group 1 are ticked, the first option of
             ' radio group 1 is selected, and the third option of radio group 2 is selected.
-            .gudtチェックボックス項目Data(1).mblnchkNm2_Chk = True
-            .gudtチェックボックス項目Data(1).mblnchkNm3_Chk = True
-            .gudtラジオボックス項目Data(1).mblnchkNm1_Chk = True
-            .gudtラジオボックス項目Data(2).mblnchkNm3_Chk = True
+            .gudtチェックボックス項目Data(C_チェック1).mblnchkNm2_Chk = True
+            .gudtチェックボックス項目Data(C_チェック1).mblnchkNm3_Chk = True
+            .gudtラジオボックス項目Data(C_ラジオ1).mblnchkNm1_Chk = True
+            .gudtラジオボックス項目Data(C_ラジオ2).mblnchkNm3_Chk = True
             .gblnSNAME_Home_get = True
             ' Blocks until the dialog closes. Everything after it is shutdown.
             .ShowDialog()
@@ -466,9 +466,9 @@ Public Class mFrmYD6001
         objFileStream.Close()
     End Sub
     ''' <summary>
-    ''' The call order fixes the indices: 0 is the title and 1 to 23 are the items. Other code
-    ''' refers to items by number (1, 5, 6, 7, 17), so inserting or reordering lines moves those
-    ''' references.
+    ''' Each line goes to the index its constant names: 0 is the title, C_店舗 (1) to C_年月日４ (23)
+    ''' the items. Other code refers to items by these constants (C_店舗, C_分類, C_部門, C_仕入先,
+    ''' C_カラー), so a line must keep its constant.
     ''' </summary>
     Private Sub subXml_to_項目Data()
         gudt項目Data(0).mintHome = 14
@@ -481,75 +481,75 @@ Public Class mFrmYD6001
 
         '項目
         lstrAryData = Split(mXml画面定義.Xml店舗, ",")
-        Call sub各項目定義変換処理(lstrAryData, 1)
+        Call sub各項目定義変換処理(lstrAryData, C_店舗)
         lstrAryData = Split(mXml画面定義.Xml年月, ",")
-        Call sub各項目定義変換処理(lstrAryData, 2)
+        Call sub各項目定義変換処理(lstrAryData, C_年月)
         lstrAryData = Split(mXml画面定義.Xml日付, ",")
-        Call sub各項目定義変換処理(lstrAryData, 3)
+        Call sub各項目定義変換処理(lstrAryData, C_日付)
 
         lstrAryData = Split(mXml画面定義.Xml大分類, ",")
-        Call sub各項目定義変換処理(lstrAryData, 4)
+        Call sub各項目定義変換処理(lstrAryData, C_大分)
         lstrAryData = Split(mXml画面定義.Xml分類, ",")
-        Call sub各項目定義変換処理(lstrAryData, 5)
+        Call sub各項目定義変換処理(lstrAryData, C_分類)
         lstrAryData = Split(mXml画面定義.Xml部門, ",")
-        Call sub各項目定義変換処理(lstrAryData, 6)
+        Call sub各項目定義変換処理(lstrAryData, C_部門)
         lstrAryData = Split(mXml画面定義.Xml仕入先, ",")
-        Call sub各項目定義変換処理(lstrAryData, 7)
+        Call sub各項目定義変換処理(lstrAryData, C_仕入先)
         lstrAryData = Split(mXml画面定義.Xmlメーカー, ",")
-        Call sub各項目定義変換処理(lstrAryData, 8)
+        Call sub各項目定義変換処理(lstrAryData, C_メーカー)
         lstrAryData = Split(mXml画面定義.Xml商品, ",")
-        Call sub各項目定義変換処理(lstrAryData, 9)
+        Call sub各項目定義変換処理(lstrAryData, C_商品)
         lstrAryData = Split(mXml画面定義.Xml得意先, ",")
-        Call sub各項目定義変換処理(lstrAryData, 10)
+        Call sub各項目定義変換処理(lstrAryData, C_得意先)
         lstrAryData = Split(mXml画面定義.Xml担当者, ",")
-        Call sub各項目定義変換処理(lstrAryData, 11)
+        Call sub各項目定義変換処理(lstrAryData, C_担当者)
         lstrAryData = Split(mXml画面定義.Xmlクラス, ",")
-        Call sub各項目定義変換処理(lstrAryData, 12)
+        Call sub各項目定義変換処理(lstrAryData, C_クラス)
         lstrAryData = Split(mXml画面定義.Xml委託, ",")
-        Call sub各項目定義変換処理(lstrAryData, 13)
+        Call sub各項目定義変換処理(lstrAryData, C_委託)
         lstrAryData = Split(mXml画面定義.Xmlレポート, ",")
-        Call sub各項目定義変換処理(lstrAryData, 14)
+        Call sub各項目定義変換処理(lstrAryData, C_レポート)
         lstrAryData = Split(mXml画面定義.Xmlレジ, ",")
-        Call sub各項目定義変換処理(lstrAryData, 15)
+        Call sub各項目定義変換処理(lstrAryData, C_レジ)
         lstrAryData = Split(mXml画面定義.Xml品番, ",")
-        Call sub各項目定義変換処理(lstrAryData, 16)
+        Call sub各項目定義変換処理(lstrAryData, C_品番)
         lstrAryData = Split(mXml画面定義.Xmlカラー, ",")
-        Call sub各項目定義変換処理(lstrAryData, 17)
+        Call sub各項目定義変換処理(lstrAryData, C_カラー)
         lstrAryData = Split(mXml画面定義.Xmlサイズ, ",")
-        Call sub各項目定義変換処理(lstrAryData, 18)
+        Call sub各項目定義変換処理(lstrAryData, C_サイズ)
         lstrAryData = Split(mXml画面定義.Xml季節, ",")
-        Call sub各項目定義変換処理(lstrAryData, 19)
+        Call sub各項目定義変換処理(lstrAryData, C_季節)
         lstrAryData = Split(mXml画面定義.Xml年月日, ",")
-        Call sub各項目定義変換処理(lstrAryData, 20)
+        Call sub各項目定義変換処理(lstrAryData, C_年月日)
         lstrAryData = Split(mXml画面定義.Xml年月日２, ",")
-        Call sub各項目定義変換処理(lstrAryData, 21)
+        Call sub各項目定義変換処理(lstrAryData, C_年月日２)
         lstrAryData = Split(mXml画面定義.Xml年月日３, ",")
-        Call sub各項目定義変換処理(lstrAryData, 22)
+        Call sub各項目定義変換処理(lstrAryData, C_年月日３)
         lstrAryData = Split(mXml画面定義.Xml年月日４, ",")
-        Call sub各項目定義変換処理(lstrAryData, 23)
+        Call sub各項目定義変換処理(lstrAryData, C_年月日４)
 
         'チェックボックス
         lstrAryData = Split(mXml画面定義.Xmlチェック1, ",")
-        Call subチェックボックス定義変換処理(lstrAryData, 1)
+        Call subチェックボックス定義変換処理(lstrAryData, C_チェック1)
         lstrAryData = Split(mXml画面定義.Xmlチェック2, ",")
-        Call subチェックボックス定義変換処理(lstrAryData, 2)
+        Call subチェックボックス定義変換処理(lstrAryData, C_チェック2)
         'ラジオボックス
         lstrAryData = Split(mXml画面定義.Xmlラジオ1, ",")
-        Call subラジオボックス定義変換処理(lstrAryData, 1)
+        Call subラジオボックス定義変換処理(lstrAryData, C_ラジオ1)
         lstrAryData = Split(mXml画面定義.Xmlラジオ2, ",")
-        Call subラジオボックス定義変換処理(lstrAryData, 2)
+        Call subラジオボックス定義変換処理(lstrAryData, C_ラジオ2)
         lstrAryData = Split(mXml画面定義.Xmlラジオ3, ",")
-        Call subラジオボックス定義変換処理(lstrAryData, 3)
+        Call subラジオボックス定義変換処理(lstrAryData, C_ラジオ3)
 
         '帳票ヘッダー行
         lstrAryData = Split(mXml画面定義.Xml帳票ヘッダーA, ",")
-        Call sub帳票ヘッダー項目定義変換処理(lstrAryData, 1)
+        Call sub帳票ヘッダー項目定義変換処理(lstrAryData, C_ヘッダー1)
         lstrAryData = Split(mXml画面定義.Xml帳票ヘッダーB, ",")
-        Call sub帳票ヘッダー項目定義変換処理(lstrAryData, 2)
+        Call sub帳票ヘッダー項目定義変換処理(lstrAryData, C_ヘッダー2)
         lstrAryData = Split(mXml画面定義.Xml帳票ヘッダーC, ",")
-        Call sub帳票ヘッダー項目定義変換処理(lstrAryData, 3)
+        Call sub帳票ヘッダー項目定義変換処理(lstrAryData, C_ヘッダー3)
         lstrAryData = Split(mXml画面定義.Xml帳票ヘッダーD, ",")
-        Call sub帳票ヘッダー項目定義変換処理(lstrAryData, 4)
+        Call sub帳票ヘッダー項目定義変換処理(lstrAryData, C_ヘッダー4)
 
         gstrPrinterNm = mXml画面定義.Xmlプリンター
 
@@ -674,7 +674,7 @@ Public Class mFrmYD6001
             gudt項目Data(intI).mintToTxtFlag = 0
         End If
         'INDEX==16の時は、textBox型が異なる  Stringでセットする INDEX==省略
-        If intI = 16 Then
+        If intI = C_品番 Then
             ' Item 16 keeps its bounds as strings, because its default upper bound is letters that
             ' a numeric conversion would reject.
             gudt項目Data(intI).mstrInitFrom = strData(13)
@@ -751,8 +751,8 @@ Public Class mFrmYD6001
 
     Public Sub gFrmプリント範囲_TxtIn(ByVal e As Integer)
         Select Case e
-            Case 34
-            Case 36
+            Case C_カラーT
+            Case C_サイズT
         End Select
 
     End Sub
@@ -780,8 +780,8 @@ Public Class mFrmYD6001
     Public Sub gFrmプリント範囲_TxtChg(ByVal e As Integer)
         With gFrmプリント範囲
             Select Case e
-                Case 34
-                Case 36
+                Case C_カラーT
+                Case C_サイズT
             End Select
         End With
     End Sub
@@ -795,8 +795,8 @@ Public Class mFrmYD6001
                 If .mblnChk_Cancel Then
                 Else
                     Select Case e
-                        Case 34
-                        Case 36
+                        Case C_カラーT
+                        Case C_サイズT
                     End Select
                 End If
                 .mblnChk_Cancel = False
@@ -873,7 +873,7 @@ Public Class mFrmYD6001
             '----------------------------------------------
             '全てのＫｅｙについて以下処理追加　　2011/03
             '----------------------------------------------
-            gudt項目Data(1).mintFlag = 0
+            gudt項目Data(C_店舗).mintFlag = 0
             .lbl店舗.Visible = False
             .txt店舗From.Visible = False
             .cbo店舗From.Visible = False
@@ -885,7 +885,7 @@ Public Class mFrmYD6001
             .lbl店舗Note.Visible = False
 
 
-            gudt項目Data(5).mintFlag = 0
+            gudt項目Data(C_分類).mintFlag = 0
             .lbl分類.Visible = False
             .txt分類From.Visible = False
             .cbo分類From.Visible = False
@@ -897,7 +897,7 @@ Public Class mFrmYD6001
             .lbl分類Note.Visible = False
 
 
-            gudt項目Data(6).mintFlag = 0
+            gudt項目Data(C_部門).mintFlag = 0
             .lbl部門.Visible = False
             .txt部門From.Visible = False
             .cbo部門From.Visible = False
@@ -908,7 +908,7 @@ Public Class mFrmYD6001
             .lbl部門NmTo.Visible = False
             .lbl部門Note.Visible = False
 
-            gudt項目Data(7).mintFlag = 0
+            gudt項目Data(C_仕入先).mintFlag = 0
             .lbl仕入先.Visible = False
             .txt仕入先From.Visible = False
             .cbo仕入先From.Visible = False
@@ -923,11 +923,11 @@ Public Class mFrmYD6001
                 Case 2
                     '店舗別
                     If .rbn1_2.Checked = True Then
-                        gudt項目Data(1).mintFlag = 1
+                        gudt項目Data(C_店舗).mintFlag = 1
                         .lbl店舗.Visible = True
                         .txt店舗From.Visible = True
                         .cbo店舗From.Visible = True
-                        If gudt項目Data(1).mintToTxtFlag = 1 Then
+                        If gudt項目Data(C_店舗).mintToTxtFlag = 1 Then
                             .lbl店舗から.Visible = True
                             .txt店舗To.Visible = True
                             .cbo店舗To.Visible = True
@@ -939,11 +939,11 @@ Public Class mFrmYD6001
                 Case 3
                     '分類別
                     If .rbn1_3.Checked = True Then
-                        gudt項目Data(1).mintFlag = 1
+                        gudt項目Data(C_店舗).mintFlag = 1
                         .lbl店舗.Visible = True
                         .txt店舗From.Visible = True
                         .cbo店舗From.Visible = True
-                        If gudt項目Data(1).mintToTxtFlag = 1 Then
+                        If gudt項目Data(C_店舗).mintToTxtFlag = 1 Then
                             .lbl店舗から.Visible = True
                             .txt店舗To.Visible = True
                             .cbo店舗To.Visible = True
@@ -951,11 +951,11 @@ Public Class mFrmYD6001
                             .lbl店舗NmTo.Visible = True
                             .lbl店舗Note.Visible = True
                         End If
-                        gudt項目Data(5).mintFlag = 1
+                        gudt項目Data(C_分類).mintFlag = 1
                         .lbl分類.Visible = True
                         .txt分類From.Visible = True
                         .cbo分類From.Visible = True
-                        If gudt項目Data(5).mintToTxtFlag = 1 Then
+                        If gudt項目Data(C_分類).mintToTxtFlag = 1 Then
                             .lbl分類から.Visible = True
                             .txt分類To.Visible = True
                             .cbo分類To.Visible = True
@@ -968,11 +968,11 @@ Public Class mFrmYD6001
                 Case 4
                     '部門別
                     If .rbn1_4.Checked = True Then
-                        gudt項目Data(1).mintFlag = 1
+                        gudt項目Data(C_店舗).mintFlag = 1
                         .lbl店舗.Visible = True
                         .txt店舗From.Visible = True
                         .cbo店舗From.Visible = True
-                        If gudt項目Data(1).mintToTxtFlag = 1 Then
+                        If gudt項目Data(C_店舗).mintToTxtFlag = 1 Then
                             .lbl店舗から.Visible = True
                             .txt店舗To.Visible = True
                             .cbo店舗To.Visible = True
@@ -980,11 +980,11 @@ Public Class mFrmYD6001
                             .lbl店舗NmTo.Visible = True
                             .lbl店舗Note.Visible = True
                         End If
-                        gudt項目Data(5).mintFlag = 1
+                        gudt項目Data(C_分類).mintFlag = 1
                         .lbl分類.Visible = True
                         .txt分類From.Visible = True
                         .cbo分類From.Visible = True
-                        If gudt項目Data(5).mintToTxtFlag = 1 Then
+                        If gudt項目Data(C_分類).mintToTxtFlag = 1 Then
                             .lbl分類から.Visible = True
                             .txt分類To.Visible = True
                             .cbo分類To.Visible = True
@@ -993,12 +993,12 @@ Public Class mFrmYD6001
                             .lbl分類Note.Visible = True
                         End If
 
-                        gudt項目Data(6).mintFlag = 1
+                        gudt項目Data(C_部門).mintFlag = 1
                         .lbl部門.Visible = True
                         .txt部門From.Visible = True
                         .cbo部門From.Visible = True
 
-                        If gudt項目Data(6).mintToTxtFlag = 1 Then
+                        If gudt項目Data(C_部門).mintToTxtFlag = 1 Then
                             .lbl部門から.Visible = True
                             .txt部門To.Visible = True
                             .cbo部門To.Visible = True
@@ -1010,11 +1010,11 @@ Public Class mFrmYD6001
                 Case 5
                     '仕入先別
                     If .rbn1_5.Checked = True Then
-                        gudt項目Data(1).mintFlag = 1
+                        gudt項目Data(C_店舗).mintFlag = 1
                         .lbl店舗.Visible = True
                         .txt店舗From.Visible = True
                         .cbo店舗From.Visible = True
-                        If gudt項目Data(1).mintToTxtFlag = 1 Then
+                        If gudt項目Data(C_店舗).mintToTxtFlag = 1 Then
                             .lbl店舗から.Visible = True
                             .txt店舗To.Visible = True
                             .cbo店舗To.Visible = True
@@ -1022,11 +1022,11 @@ Public Class mFrmYD6001
                             .lbl店舗NmTo.Visible = True
                             .lbl店舗Note.Visible = True
                         End If
-                        gudt項目Data(5).mintFlag = 1
+                        gudt項目Data(C_分類).mintFlag = 1
                         .lbl分類.Visible = True
                         .txt分類From.Visible = True
                         .cbo分類From.Visible = True
-                        If gudt項目Data(5).mintToTxtFlag = 1 Then
+                        If gudt項目Data(C_分類).mintToTxtFlag = 1 Then
                             .lbl分類から.Visible = True
                             .txt分類To.Visible = True
                             .cbo分類To.Visible = True
@@ -1035,12 +1035,12 @@ Public Class mFrmYD6001
                             .lbl分類Note.Visible = True
                         End If
 
-                        gudt項目Data(6).mintFlag = 1
+                        gudt項目Data(C_部門).mintFlag = 1
                         .lbl部門.Visible = True
                         .txt部門From.Visible = True
                         .cbo部門From.Visible = True
 
-                        If gudt項目Data(6).mintToTxtFlag = 1 Then
+                        If gudt項目Data(C_部門).mintToTxtFlag = 1 Then
                             .lbl部門から.Visible = True
                             .txt部門To.Visible = True
                             .cbo部門To.Visible = True
@@ -1049,12 +1049,12 @@ Public Class mFrmYD6001
                             .lbl部門Note.Visible = True
                         End If
                     End If
-                    gudt項目Data(7).mintFlag = 1
+                    gudt項目Data(C_仕入先).mintFlag = 1
                     .lbl仕入先.Visible = True
                     .txt仕入先From.Visible = True
                     .cbo仕入先From.Visible = True
 
-                    If gudt項目Data(7).mintToTxtFlag = 1 Then
+                    If gudt項目Data(C_仕入先).mintToTxtFlag = 1 Then
                         .lbl仕入先から.Visible = True
                         .txt仕入先To.Visible = True
                         .cbo仕入先To.Visible = True
@@ -1066,11 +1066,11 @@ Public Class mFrmYD6001
                 Case 6
                     '単品別(数量)
                     If .rbn1_6.Checked = True Then
-                        gudt項目Data(1).mintFlag = 1
+                        gudt項目Data(C_店舗).mintFlag = 1
                         .lbl店舗.Visible = True
                         .txt店舗From.Visible = True
                         .cbo店舗From.Visible = True
-                        If gudt項目Data(1).mintToTxtFlag = 1 Then
+                        If gudt項目Data(C_店舗).mintToTxtFlag = 1 Then
                             .lbl店舗から.Visible = True
                             .txt店舗To.Visible = True
                             .cbo店舗To.Visible = True
@@ -1078,11 +1078,11 @@ Public Class mFrmYD6001
                             .lbl店舗NmTo.Visible = True
                             .lbl店舗Note.Visible = True
                         End If
-                        gudt項目Data(5).mintFlag = 1
+                        gudt項目Data(C_分類).mintFlag = 1
                         .lbl分類.Visible = True
                         .txt分類From.Visible = True
                         .cbo分類From.Visible = True
-                        If gudt項目Data(5).mintToTxtFlag = 1 Then
+                        If gudt項目Data(C_分類).mintToTxtFlag = 1 Then
                             .lbl分類から.Visible = True
                             .txt分類To.Visible = True
                             .cbo分類To.Visible = True
@@ -1091,12 +1091,12 @@ Public Class mFrmYD6001
                             .lbl分類Note.Visible = True
                         End If
 
-                        gudt項目Data(6).mintFlag = 1
+                        gudt項目Data(C_部門).mintFlag = 1
                         .lbl部門.Visible = True
                         .txt部門From.Visible = True
                         .cbo部門From.Visible = True
 
-                        If gudt項目Data(6).mintToTxtFlag = 1 Then
+                        If gudt項目Data(C_部門).mintToTxtFlag = 1 Then
                             .lbl部門から.Visible = True
                             .txt部門To.Visible = True
                             .cbo部門To.Visible = True
@@ -1105,12 +1105,12 @@ Public Class mFrmYD6001
                             .lbl部門Note.Visible = True
                         End If
                     End If
-                    gudt項目Data(7).mintFlag = 1
+                    gudt項目Data(C_仕入先).mintFlag = 1
                     .lbl仕入先.Visible = True
                     .txt仕入先From.Visible = True
                     .cbo仕入先From.Visible = True
 
-                    If gudt項目Data(7).mintToTxtFlag = 1 Then
+                    If gudt項目Data(C_仕入先).mintToTxtFlag = 1 Then
                         .lbl仕入先から.Visible = True
                         .txt仕入先To.Visible = True
                         .cbo仕入先To.Visible = True
@@ -1121,11 +1121,11 @@ Public Class mFrmYD6001
                 Case 7
                     '単品別(金額)
                     If .rbn1_7.Checked = True Then
-                        gudt項目Data(1).mintFlag = 1
+                        gudt項目Data(C_店舗).mintFlag = 1
                         .lbl店舗.Visible = True
                         .txt店舗From.Visible = True
                         .cbo店舗From.Visible = True
-                        If gudt項目Data(1).mintToTxtFlag = 1 Then
+                        If gudt項目Data(C_店舗).mintToTxtFlag = 1 Then
                             .lbl店舗から.Visible = True
                             .txt店舗To.Visible = True
                             .cbo店舗To.Visible = True
@@ -1133,11 +1133,11 @@ Public Class mFrmYD6001
                             .lbl店舗NmTo.Visible = True
                             .lbl店舗Note.Visible = True
                         End If
-                        gudt項目Data(5).mintFlag = 1
+                        gudt項目Data(C_分類).mintFlag = 1
                         .lbl分類.Visible = True
                         .txt分類From.Visible = True
                         .cbo分類From.Visible = True
-                        If gudt項目Data(5).mintToTxtFlag = 1 Then
+                        If gudt項目Data(C_分類).mintToTxtFlag = 1 Then
                             .lbl分類から.Visible = True
                             .txt分類To.Visible = True
                             .cbo分類To.Visible = True
@@ -1146,12 +1146,12 @@ Public Class mFrmYD6001
                             .lbl分類Note.Visible = True
                         End If
 
-                        gudt項目Data(6).mintFlag = 1
+                        gudt項目Data(C_部門).mintFlag = 1
                         .lbl部門.Visible = True
                         .txt部門From.Visible = True
                         .cbo部門From.Visible = True
 
-                        If gudt項目Data(6).mintToTxtFlag = 1 Then
+                        If gudt項目Data(C_部門).mintToTxtFlag = 1 Then
                             .lbl部門から.Visible = True
                             .txt部門To.Visible = True
                             .cbo部門To.Visible = True
@@ -1160,12 +1160,12 @@ Public Class mFrmYD6001
                             .lbl部門Note.Visible = True
                         End If
                     End If
-                    gudt項目Data(7).mintFlag = 1
+                    gudt項目Data(C_仕入先).mintFlag = 1
                     .lbl仕入先.Visible = True
                     .txt仕入先From.Visible = True
                     .cbo仕入先From.Visible = True
 
-                    If gudt項目Data(7).mintToTxtFlag = 1 Then
+                    If gudt項目Data(C_仕入先).mintToTxtFlag = 1 Then
                         .lbl仕入先から.Visible = True
                         .txt仕入先To.Visible = True
                         .cbo仕入先To.Visible = True
@@ -1367,7 +1367,7 @@ Public Class mFrmYD6001
         Dim strData As String
         Dim intI As Integer
         strData = ""
-        intI = 2
+        intI = C_ヘッダー2
         Select Case gintRbn1_Type
             Case 1
                 '店舗別
@@ -1414,7 +1414,7 @@ Public Class mFrmYD6001
         End Select
         ' From here on the figure headings come from header row 1. Field 1 of that row is not
         ' used.
-        intI = 1
+        intI = C_ヘッダー1
 
         Select Case gintRbn1_Type
             Case 1, 2
@@ -2059,13 +2059,13 @@ Public Class mFrmYD6001
             .CntFP.mcntFPstrMsg = ""
             .CntFP.cntsubFP_Disp(5)
             Select Case e
-                Case 17
+                Case C_F設定
                     Dim frmD As New FrmYD6001_設定
                     frmD.ShowDialog()
                     frmD.Dispose()
                     frmD = Nothing
                     .CntFP.cntsubFP_Disp(1)
-                Case 1
+                Case C_F終了
                     ' Takes the operator number from the dialog, so FormClosed writes it back to
                     ' the settings.
                     glngIni担当者 = .glngIni担当者
@@ -2073,7 +2073,7 @@ Public Class mFrmYD6001
 
                     '---------------------
                     Me.Close()
-                Case 5
+                Case C_F印刷
                     '------------------------
                     If fnc実行条件チェック() = True Then
                         '-----------
@@ -2084,7 +2084,7 @@ Public Class mFrmYD6001
                             objRpt = Nothing
                         End If
                     End If
-                Case 6
+                Case C_F即印刷
                     '印字
                     If fnc実行条件チェック() = True Then
                         If Fncデータ取得実行() = True Then
@@ -2108,7 +2108,7 @@ Public Class mFrmYD6001
                             gFrmプリント範囲.CntFP.cntsubFP_Disp(5)
                         End If
                     End If
-                Case 7
+                Case C_FＰＤＦ
                     '印字
                     If fnc実行条件チェック() = True Then
                         If Fncデータ取得実行() = True Then
@@ -2133,7 +2133,7 @@ Public Class mFrmYD6001
                             .CntFP.cntsubFP_Disp(5)
                         End If
                     End If
-                Case 8
+                Case C_FＣＳＶ
                     '印字
                     If fnc実行条件チェック() = True Then
                         If Fncデータ取得実行() = True Then
@@ -2198,14 +2198,14 @@ Public Class mFrmYD6001
         With gFrm集計明細
 
             '**** 店舗：３
-            If gudt項目Data(1).mintFlag <> 0 Then
+            If gudt項目Data(C_店舗).mintFlag <> 0 Then
                 '範囲設定
                 '可否
                 If gintIni処理店舗 = 99999 Then
                     ' With mintFlag 10 or 11, the store codes come from the store selection list
                     ' instead of the From/To boxes.
-                    If gudt項目Data(1).mintFlag = 10 _
-                        Or gudt項目Data(1).mintFlag = 11 Then
+                    If gudt項目Data(C_店舗).mintFlag = 10 _
+                        Or gudt項目Data(C_店舗).mintFlag = 11 Then
 
                         Call sub店舗_範囲_To_集計()
 
@@ -2230,7 +2230,7 @@ Public Class mFrmYD6001
                 End If
             End If
             '**** 分類：５
-            If gudt項目Data(5).mintFlag = 1 Then
+            If gudt項目Data(C_分類).mintFlag = 1 Then
                 '範囲設定
                 '可否
                 If CLng(gFrmプリント範囲.txt分類From.Text) = 0 And CLng(gFrmプリント範囲.txt分類To.Text) >= 9999 Then
@@ -2238,7 +2238,7 @@ Public Class mFrmYD6001
                 Else
                     '範囲
                     .gPara基本(5).blnWhereFlag = True
-                    If gudt項目Data(5).mintToTxtFlag = 1 Then   '画面設定順対応  2011/3
+                    If gudt項目Data(C_分類).mintToTxtFlag = 1 Then   '画面設定順対応  2011/3
                         .gPara基本(5).lngFrom = CLng(gFrmプリント範囲.txt分類From.Text)
                         .gPara基本(5).lngTo = CLng(gFrmプリント範囲.txt分類To.Text)
                     Else
@@ -2253,9 +2253,9 @@ Public Class mFrmYD6001
                 End If
             End If
             '**** 部門：６
-            If gudt項目Data(6).mintFlag <> 0 Then
-                If gudt項目Data(6).mintFlag = 10 _
-                    Or gudt項目Data(6).mintFlag = 11 Then
+            If gudt項目Data(C_部門).mintFlag <> 0 Then
+                If gudt項目Data(C_部門).mintFlag = 10 _
+                    Or gudt項目Data(C_部門).mintFlag = 11 Then
 
                     Call sub部門_範囲_To_集計()
 
@@ -2266,7 +2266,7 @@ Public Class mFrmYD6001
                         GoTo 部門_End
                     Else
                         .gPara基本(6).blnWhereFlag = True
-                        If gudt項目Data(6).mintToTxtFlag = 1 Then
+                        If gudt項目Data(C_部門).mintToTxtFlag = 1 Then
                             .gPara基本(6).lngFrom = CLng(gFrmプリント範囲.txt部門From.Text)
                             .gPara基本(6).lngTo = CLng(gFrmプリント範囲.txt部門To.Text)
                         Else
@@ -2279,9 +2279,9 @@ Public Class mFrmYD6001
                 End If
             End If
         部門_End:
-            If gudt項目Data(7).mintFlag <> 0 Then
-                If gudt項目Data(7).mintFlag = 10 _
-                    Or gudt項目Data(7).mintFlag = 11 Then
+            If gudt項目Data(C_仕入先).mintFlag <> 0 Then
+                If gudt項目Data(C_仕入先).mintFlag = 10 _
+                    Or gudt項目Data(C_仕入先).mintFlag = 11 Then
 
                     Call sub仕入先_範囲_To_集計()
 
@@ -2290,7 +2290,7 @@ Public Class mFrmYD6001
                         GoTo 仕入先_End
                     Else
                         .gPara基本(7).blnWhereFlag = True
-                        If gudt項目Data(7).mintToTxtFlag = 1 Then
+                        If gudt項目Data(C_仕入先).mintToTxtFlag = 1 Then
                             .gPara基本(7).lngFrom = CLng(gFrmプリント範囲.txt仕入先From.Text)
                             .gPara基本(7).lngTo = CLng(gFrmプリント範囲.txt仕入先To.Text)
                         Else
@@ -2302,13 +2302,13 @@ Public Class mFrmYD6001
                 End If
             End If
         仕入先_End:
-            If gudt項目Data(17).mintFlag = 1 Then
+            If gudt項目Data(C_カラー).mintFlag = 1 Then
                 If CLng(gFrmプリント範囲.txtカラーFrom.Text) = 0 And CLng(gFrmプリント範囲.txtカラーTo.Text) >= 99999 Then
 
                 Else
                     ' Item 17 (the txtカラー boxes) filters through gPara基本(37).
                     .gPara基本(37).blnWhereFlag = True
-                    If gudt項目Data(17).mintToTxtFlag = 1 Then
+                    If gudt項目Data(C_カラー).mintToTxtFlag = 1 Then
                         .gPara基本(37).lngFrom = CLng(gFrmプリント範囲.txtカラーFrom.Text)
                         .gPara基本(37).lngTo = CLng(gFrmプリント範囲.txtカラーTo.Text)
                     Else
@@ -2634,7 +2634,7 @@ Public Class mFrmYD6001
             .gintDataTableNo = 1       ' データセットテーブル指定
 
             ' データ取得処理
-            .gintBaraType = 1
+            .gintBaraType = C_バラ
 
             'イベント処理
             .gblnFrmDisp = True
@@ -2748,7 +2748,7 @@ Public Class mFrmYD6001
             .gintDataTableNo = 1       ' データセットテーブル指定
 
             ' データ取得処理
-            .gintBaraType = 1
+            .gintBaraType = C_バラ
 
             'イベント処理
             .gblnFrmDisp = True
@@ -2845,7 +2845,7 @@ Public Class mFrmYD6001
             .gintDataTableNo = 1       ' データセットテーブル指定
 
             ' データ取得処理
-            .gintBaraType = 1
+            .gintBaraType = C_バラ
 
             'イベント処理
             .gblnFrmDisp = True
@@ -3026,7 +3026,7 @@ Public Class mFrmYD6001
 
 
         With gFrmプリント範囲
-            If .gudtラジオボックス項目Data(1).mintFlag = 1 Then
+            If .gudtラジオボックス項目Data(C_ラジオ1).mintFlag = 1 Then
                 If .rbn1_1.Checked = True Then
                     gintRbn1_Type = 1
                 ElseIf .rbn1_2.Checked = True Then
@@ -3046,7 +3046,7 @@ Public Class mFrmYD6001
 
                 End If
             End If
-            If .gudtラジオボックス項目Data(2).mintFlag = 1 Then
+            If .gudtラジオボックス項目Data(C_ラジオ2).mintFlag = 1 Then
                 If .rbn2_1.Checked = True Then
                     gintRbn2_Type = 1
                 ElseIf .rbn2_2.Checked = True Then
@@ -3066,7 +3066,7 @@ Public Class mFrmYD6001
 
                 End If
             End If
-            If .gudtラジオボックス項目Data(3).mintFlag = 1 Then
+            If .gudtラジオボックス項目Data(C_ラジオ3).mintFlag = 1 Then
                 If .rbn3_1.Checked = True Then
                     gintRbn3_Type = 1
                 ElseIf .rbn3_2.Checked = True Then
@@ -3086,7 +3086,7 @@ Public Class mFrmYD6001
 
                 End If
             End If
-            If .gudtチェックボックス項目Data(1).mintFlag = 1 Then
+            If .gudtチェックボックス項目Data(C_チェック1).mintFlag = 1 Then
                 If .chk1_1.Checked = True Then
                     gblnChk1_Flag1 = True
                 End If
@@ -3113,7 +3113,7 @@ Public Class mFrmYD6001
 
                 End If
             End If
-            If .gudtチェックボックス項目Data(2).mintFlag = 1 Then
+            If .gudtチェックボックス項目Data(C_チェック2).mintFlag = 1 Then
                 If .chk2_1.Checked = True Then
                     gblnChk2_Flag1 = True
                 End If
