@@ -249,11 +249,9 @@ Public Class RptYD6001_Out
         ' timestamp.
         Me.Fields("DATE").Value = Format(Now, "印字日時 : yyyy年MM月dd日 HH:mm:ss")
 
-        '1.2.4 対応
         Me.Fields("TITLE").Value = gFrmプリント範囲.CntHP.mcntHP_NAME(0)
 
         '2002.10.09 追加
-        'From 工事中 2002 10 21
         lblTENPO.Visible = True
         lblTenpoCD.Visible = True
         lblTENPONM.Visible = True
@@ -273,9 +271,6 @@ Public Class RptYD6001_Out
         txtKANRI.Visible = False
         txtERIEKI.Visible = False
 
-
-
-        'To   工事中 2002 10 21
 
         Select Case gintRbn1_Type
             Case 1, 2
